@@ -2,7 +2,6 @@ Imports C1.Win.C1BarCode
 Imports System.Drawing.Printing
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
-Imports System.String
 Imports Microsoft.VisualBasic
 Imports RareFind.DigitalDocumentCreation
 

@@ -164,7 +164,7 @@ Partial Public Class mainform
         If z2.Exists = False Then
             MsgBox("Starting a new Sales file for this year. This may take a minute or two ", MsgBoxStyle.Information)
             Cursor = Cursors.WaitCursor
-            resetsalesFile(Trim(xmlUtilfil0.xmlstockfile0) & ".Pbr", FILENAME & taxyear & ".Pbs", 0, 0, saleLn)
+            resetsalesFile(Trim(xmlUtilfil0.xmlstockfile0) & ".Pbr", Trim(xmlUtilfil0.xmlstockfile0) & taxyear & ".Pbs", 0, 0, saleLn)
         End If
         z2 = Nothing
         Cursor = Cursors.Default

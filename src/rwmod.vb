@@ -74,10 +74,11 @@ OE10:
             listtofill.Items.Clear()
         End If
         Dim num1 As Integer
-        For Each foundFile As String In My.Computer.FileSystem.GetFiles(frompath1, FileIO.SearchOption.SearchTopLevelOnly, patern)
-            num1 = foundFile.ToString.LastIndexOf("\")
-            ' LastIndexOf is zero-based and Mid is one-based, so +2 starts just after the
-            ' backslash. For "C:\d\a.fil" the backslash is at 4 and Mid from 6 gives "a.fil".
+        ' The pattern is trimmed as Windows does; under Mono a trailing blank matches nothing.
+        For Each foundFile As String In My.Computer.FileSystem.GetFiles(frompath1, FileIO.SearchOption.SearchTopLevelOnly, Trim(patern))
+            num1 = foundFile.ToString.LastIndexOfAny("\/".ToCharArray)
+            ' LastIndexOfAny is zero-based and Mid is one-based, so +2 starts just after the last
+            ' backslash, or slash under Mono. For "C:\d\a.fil" it is at 4 and Mid from 6 gives "a.fil".
             num1 = num1 + 2
             listtofill.Items.Add(Mid(foundFile, num1))
         Next

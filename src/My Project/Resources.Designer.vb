@@ -1,0 +1,24 @@
+Namespace My.Resources
+
+    ''' <summary>The project's own resources (My Project\Resources.resx).</summary>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If resourceMan Is Nothing Then
+                    resourceMan = New Global.System.Resources.ResourceManager("xmlToInv.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        ''' <summary>A white picture, used where a letterhead picture is missing.</summary>
+        Friend ReadOnly Property white() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("white"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -1,0 +1,69 @@
+''' <summary>
+''' Runs a test's window work on a thread of its own, as the program runs on its one UI thread,
+''' and answers the message boxes and input boxes it shows, in turn, as a person would.
+''' </summary>
+Public Module Ui
+    ' Answers for the dialogs to come: a DialogResult, or a String typed into an input box.
+    Public Answers As New Queue(Of Object)
+    ' The text of every dialog answered, in order.
+    Public Shown As New List(Of String)
+
+    ''' <summary>A fresh copy of sample/ made the current folder, as README's start does.</summary>
+    Public Function NewCompany() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "xmlToInvTest" & Guid.NewGuid.ToString("N"))
+        FileIO.FileSystem.CopyDirectory(IO.Path.Combine(RepoRoot(), "sample"), dir)
+        Environment.CurrentDirectory = dir
+        Return dir
+    End Function
+
+    Public Function RepoRoot() As String
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.Directory.Exists(IO.Path.Combine(dir, "sample"))
+            dir = IO.Path.GetDirectoryName(dir.TrimEnd("/"c, "\"c))
+        Loop
+        Return dir
+    End Function
+
+    ''' <summary>Runs work on a new thread with a pump that answers dialogs; rethrows its failure.</summary>
+    Public Sub Run(ByVal work As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(
+            Sub()
+                Dim pump As New Timer With {.Interval = 200}
+                AddHandler pump.Tick, AddressOf AnswerDialogs
+                pump.Start()
+                Try
+                    work()
+                Catch ex As Exception
+                    failure = ex
+                Finally
+                    pump.Stop()
+                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                        f.Close()
+                    Next
+                End Try
+            End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        If Not t.Join(TimeSpan.FromMinutes(2)) Then t.Abort() : Throw New TimeoutException("the window work did not finish")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.Modal AndAlso Not TypeOf f Is Global.xmlToInv.viewform Then
+                ' Mono's message box draws its text itself and keeps it in a field of its own.
+                Dim text As String = String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text).Concat(
+                    f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f)))))
+                Shown.Add(f.Text & ": " & text)
+                Dim answer As Object = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                If TypeOf answer Is String Then
+                    f.Controls.OfType(Of TextBox).First.Text = answer
+                    answer = DialogResult.OK
+                End If
+                f.DialogResult = answer
+            End If
+        Next
+    End Sub
+End Module
