@@ -28,7 +28,7 @@ Partial Public Class mainform
         orderno = gettextf(num, textstr, "<uniqueCreatorIdentification>", "</uniqueCreatorIdentification>")
         IvTopRec0.order0 = orderno
         IvTopRec0.crdate0 = dateyear0 & datemonth0 & dateday0 'sorted by date to find last date ordered"20090203"
-        IvTopRec0.time0 = Format$(TimeOfDay, "hh:mm")
+        IvTopRec0.time0 = Format$(TimeOfDay, "HH:mm")
         IvTopRec0.IDay0 = dateday0
         IvTopRec0.IMonth0 = datemonth0
         IvTopRec0.IYear0 = dateyear0

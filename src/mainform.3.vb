@@ -63,7 +63,8 @@ Partial Public Class mainform
 
         emailm = "0"
         ' Needs both an M and an F in add; otherwise emailm stays "0".
-        If InStr(add, "M") > 0 And InStr(add, "F") > 0 Then emailm = xmlnumber(add.Substring(add.LastIndexOf("F"), add.LastIndexOf("M")))
+        ' The M number follows the F number: the text from the last F up to the last M.
+        If InStr(add, "M") > 0 And InStr(add, "F") > 0 Then emailm = xmlnumber(add.Substring(add.LastIndexOf("F"), add.LastIndexOf("M") - add.LastIndexOf("F")))
         'Checked add, because the first part of the mailing address keeps changeing the F may be missing.
 
         pos = xmlnumber(Trim(HEAD0(5).textdata0))

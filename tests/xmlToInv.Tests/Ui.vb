@@ -16,6 +16,34 @@ Public Module Ui
         Return dir
     End Function
 
+    ''' <summary>Writes text over a data file's bytes from offset (0-based), as a setup screen would.</summary>
+    Public Sub Patch(ByVal dir As String, ByVal file As String, ByVal offset As Integer, ByVal text As String)
+        Dim path As String = IO.Path.Combine(dir, "company", file)
+        Dim data As Byte() = IO.File.ReadAllBytes(path)
+        System.Text.Encoding.ASCII.GetBytes(text).CopyTo(data, offset)
+        IO.File.WriteAllBytes(path, data)
+    End Sub
+
+    ''' <summary>Puts order files from sample/orders (or given text) into XML-In.</summary>
+    Public Sub PutOrder(ByVal dir As String, ByVal name As String, Optional ByVal text As String = Nothing)
+        If text Is Nothing Then text = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "sample", "orders", name))
+        IO.File.WriteAllText(IO.Path.Combine(dir, "company", "XML-In", name), text)
+    End Sub
+
+    ''' <summary>Opens the main window, selects the named orders and presses the button.</summary>
+    Public Sub Press(ByVal button As String, ByVal ParamArray orders As String())
+        Run(Sub()
+                Dim main As mainform = Global.xmlToInv.My.MyProject.Forms.mainform
+                main.Show()
+                Application.DoEvents()
+                For Each name As String In orders
+                    main.fileListBox1.SetSelected(main.fileListBox1.Items.IndexOf(name), True)
+                Next
+                CType(main.Controls.Find(button, True)(0), Button).PerformClick()
+                Application.DoEvents()
+            End Sub)
+    End Sub
+
     Public Function RepoRoot() As String
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.Directory.Exists(IO.Path.Combine(dir, "sample"))

@@ -1,0 +1,130 @@
+Imports System.Xml.Linq
+
+''' <summary>Make Invoice on a GS1 purchase order (a PO_ file).</summary>
+Public Class PoOrderTests
+    Private Const Order As String = "PO_0412-55871.XML"
+
+    Private Shared Function Company() As String
+        Dim dir As String = Ui.NewCompany()
+        Ui.Answers.Clear()
+        Ui.Shown.Clear()
+        Ui.Answers.Enqueue(DialogResult.OK) ' the new sales file
+        Ui.PutOrder(dir, Order)
+        Return dir
+    End Function
+
+    Private Shared Function Part(ByVal rec As Integer) As Partrec
+        rwmod.LOADpartFile("A.Pbr", partarayENDI, 448)
+        Return part0(rec)
+    End Function
+
+    <Fact>
+    Public Sub MakeInvoiceFromPurchaseOrder()
+        Dim dir As String = Company()
+        Ui.Press("makeBut", Order)
+        Assert.Single(Ui.Shown) ' the new sales file, and nothing else
+
+        rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
+        Assert.Equal("N", IvTopRec0.Stat0)
+        Assert.Equal("0412-55871", Trim(IvTopRec0.order0))
+        Assert.Equal("18-12-2026", Trim(IvTopRec0.job0))
+        Assert.Equal("2", Trim(IvTopRec0.Actnum0))
+        Assert.Equal("0412", Trim(IvTopRec0.code0))
+        Assert.Equal("Bondi Store", Trim(IvTopRec0.name0))
+        Assert.Equal("Bob Manager", Trim(IvTopRec0.contact0))
+        Assert.Equal("165.00", Trim(IvTopRec0.invTotal0))
+        Assert.Equal("15.00", Trim(IvTopRec0.invtaxtot0))
+        ReDim IvBot10.line0(19)
+        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
+        Assert.Equal({"HAM16", "DRL18", ""}, IvBot10.line0.Take(3).Select(Function(l) Trim(l.partnum0)))
+        Assert.Equal({"2", "1"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.Qty0)))
+        Assert.Equal({"20.00", "110.00"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.cost0)))
+        Assert.Equal({"22", "121"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.Sell0)))
+
+        Assert.Equal(48, Val(Part(1).Stock0))
+        Assert.Equal(200, Val(Part(2).Stock0))
+        Assert.Equal(7, Val(Part(3).Stock0))
+        salefileRec0.salesmonth0 = New salerec(12) {}
+        rwmod.loadone("A" & taxyear & ".Pbs", 0, 1, 24, saleLn)
+        Assert.Equal(2, Val(salefileRec0.salesmonth0(0).partsoldQut0))
+        Assert.Equal(2, Val(salefileRec0.salesmonth0(Now.Month).partsoldQut0))
+        Assert.Equal(40, Val(salefileRec0.salesmonth0(0).partSoldEx0))
+
+        rwmod.loadone("Anamedata.bw3", 0, 2, 10, custln)
+        Assert.Equal("A1", Trim(custrec0.lastinv0))
+        Assert.Equal(Format(Now, "dd-MM-yyyy"), Trim(custrec0.lastdate0))
+
+        Dim ack As XDocument = XDocument.Load(IO.Path.Combine(dir, "company", "XML", "ORA-A0001.XML"))
+        Dim ids As String() = ack.Descendants("uniqueCreatorIdentification").Select(Function(x) Trim(x.Value)).ToArray
+        Assert.Contains("0412-55871", ids)
+        Assert.Contains("100002345", ids)
+        Assert.False(IO.File.Exists(IO.Path.Combine(dir, "company", "XML-In", Order)))
+        Assert.True(IO.File.Exists(IO.Path.Combine(dir, "company", "XML-In", "PO_0412-55871-A1.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub UnmatchedBranchFallsBackToAccountOneWithTheBranchCode()
+        Dim dir As String = Company()
+        Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order)).Replace("0412-55871", "0999-55871"))
+        Ui.Answers.Enqueue("1")
+        Ui.Press("makeBut", Order)
+        Assert.Contains(Ui.Shown, Function(s) s.Contains("Customer Account Not found for [ 0999 ]"))
+        rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
+        Assert.Equal("1", Trim(IvTopRec0.Actnum0))
+        Assert.Equal("0999", Trim(IvTopRec0.code0))
+        Assert.Equal("Bondi Store Hardware & Garden", Trim(IvTopRec0.name0))
+        Assert.Equal("30", Trim(IvTopRec0.term0))
+        rwmod.loadone("Anamedata.bw3", 0, 1, 10, custln)
+        Assert.Equal("A1", Trim(custrec0.lastinv0))
+    End Sub
+
+    <Fact>
+    Public Sub PriceMoreThanACentOffTakesTheStockPrice()
+        Dim dir As String = Company()
+        Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order)).Replace(">20.00<", ">19.98<").Replace(">110.00<", ">110.005<"))
+        Ui.Press("makeBut", Order)
+        Assert.Single(Ui.Shown, Function(s) s.Contains("Pricing in Invoice Number A1 May be Wrong"))
+        ReDim IvBot10.line0(19)
+        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
+        Assert.Equal(20, Val(IvBot10.line0(0).cost0))
+        Assert.Equal("110.005", Trim(IvBot10.line0(1).cost0))
+    End Sub
+
+    <Fact>
+    Public Sub QuoteMovesNoStock()
+        Dim dir As String = Company()
+        Ui.Patch(dir, "xmlUtilfil.fil", 0, "001")
+        Ui.Press("makeBut", Order)
+        rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
+        Assert.Equal("Q", IvTopRec0.Stat0)
+        Assert.Equal(50, Val(Part(1).Stock0))
+        salefileRec0.salesmonth0 = New salerec(12) {}
+        rwmod.loadone("A" & taxyear & ".Pbs", 0, 1, 24, saleLn)
+        Assert.Equal(0, Val(salefileRec0.salesmonth0(0).partsoldQut0))
+    End Sub
+
+    <Fact>
+    Public Sub FullBookSavesNothing()
+        Dim dir As String = Company()
+        Ui.Patch(dir, "AllSetup.fil", 5, "1     ")
+        IO.File.WriteAllText(IO.Path.Combine(dir, "company", "Ainvtop.iv3"), Space(IvTopLn))
+        Ui.Press("makeBut", Order)
+        Assert.Contains(Ui.Shown, Function(s) s.Contains("Invoice book A is Full"))
+        Assert.Equal(IvTopLn, New IO.FileInfo(IO.Path.Combine(dir, "company", "Ainvtop.iv3")).Length)
+        Assert.False(IO.File.Exists(IO.Path.Combine(dir, "company", "Ainvbot.iv4")))
+        rwmod.loadone("Anamedata.bw3", 0, 2, 10, custln)
+        Assert.Equal("", Trim(custrec0.lastinv0))
+        Assert.Equal(50, Val(Part(1).Stock0))
+        Assert.True(IO.File.Exists(IO.Path.Combine(dir, "company", "XML-In", Order)))
+    End Sub
+
+    <Fact>
+    Public Sub AutoDeleteRemovesTheOrder()
+        Dim dir As String = Company()
+        Ui.Patch(dir, "xmlUtilfil.fil", 4, "1")
+        Ui.Press("makeBut", Order)
+        Assert.Equal({".keep"}, IO.Directory.GetFiles(IO.Path.Combine(dir, "company", "XML-In")).Select(Function(f) IO.Path.GetFileName(f)))
+        Assert.True(IO.File.Exists(IO.Path.Combine(dir, "company", "Ainvtop.iv3")))
+    End Sub
+
+End Class
