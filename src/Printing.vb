@@ -15,6 +15,9 @@ Public Module Printing
     Public PDrawWidth As Single = 0.5
     Public alinex As Single
     Public aliney As Single
+    ' Text units per hundredth of an inch: 0.72 on a printer page under Mono, whose text is placed
+    ' and measured in points while its lines and images count hundredths of an inch as on Windows.
+    Public PrintScale As Single = 1
 
     Private TextFormat As StringFormat
 
@@ -73,15 +76,19 @@ Public Module Printing
 
     Private Function Measure(ByVal g As Graphics, ByVal text As String, ByVal f As Font) As Single
         If text = "" Then Return 0
-        Return g.MeasureString(text, f, PointF.Empty, Fmt).Width
+        Return g.MeasureString(text, f, PointF.Empty, Fmt).Width / PrintScale
     End Function
+
+    Private Sub DrawAt(ByVal g As Graphics, ByVal text As String, ByVal f As Font, ByVal br As Brush, ByVal x As Single, ByVal y As Single)
+        g.DrawString(text, f, br, x * PrintScale, y * PrintScale, Fmt)
+    End Sub
 
     ''' <summary>
     ''' Draws text centred on cx, y being its top (alignment not yet added).
     ''' </summary>
     Private Sub DrawCentred(ByVal g As Graphics, ByVal text As String, ByVal f As Font, ByVal cx As Single, ByVal y As Single)
         Using br As New SolidBrush(PForeColor)
-            g.DrawString(text, f, br, cx - Measure(g, text, f) / 2 + alinex, y + aliney, Fmt)
+            DrawAt(g, text, f, br, cx - Measure(g, text, f) / 2 + alinex, y + aliney)
         End Using
     End Sub
 
@@ -93,7 +100,7 @@ Public Module Printing
         Dim g As Graphics = PageGraphics(e)
         Using f As Font = CurrentFont(), br As New SolidBrush(PForeColor)
             If Not leftAligned Then x = x - Measure(g, text, f)
-            g.DrawString(text, f, br, x + alinex, y + aliney, Fmt)
+            DrawAt(g, text, f, br, x + alinex, y + aliney)
         End Using
     End Sub
 
@@ -127,7 +134,7 @@ Public Module Printing
                     If lines >= a Then Exit Sub
                     If lines = 0 Then lx = x Else lx = x2
                     n = FitCount(g, para, f, width - (lx - x))
-                    g.DrawString(RTrim(para.Substring(0, n)), f, br, lx + alinex, y + aliney, Fmt)
+                    DrawAt(g, RTrim(para.Substring(0, n)), f, br, lx + alinex, y + aliney)
                     y = y + b
                     lines = lines + 1
                     para = LTrim(para.Substring(n))

@@ -314,6 +314,60 @@ Partial Public Class mainform
         BringToFront()
         Cursor = Cursors.Default
     End Sub
+    Private Sub PrintBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintBut.Click
+        If fileListBox1.SelectedIndex = -1 Or Trim(fileListBox1.Text) = "" Then
+            MsgBox("No File was selected", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+        fileListBox1.Focus()
+        Cursor = Cursors.WaitCursor
+        loadnote.Visible = True
+        Enabled = False
+        ' A file that fails to read or print is skipped, and the form is still re-enabled.
+        On Error Resume Next
+        Dim fname As String
+        For Each idx As Integer In fileListBox1.SelectedIndices
+            fname = fileListBox1.Items(idx).ToString
+            xmlName = BCaseF(Mid(fname, 1, Len(fname) - 4))
+            textstr = " "
+            textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & fname)
+            ' Each order prints as View Order shows it, from cleared numbers and totals.
+            Pre = " " : InvNumber = 0 : J = 0 : I = 0 : pageNum = 1
+            temptot = 0 : tot = 0 : subtot = 0 : Gtot = 0
+            If UCase(Mid(xmlName, 1, 3)) = "PO_" Then viewtype = 8 Else viewtype = 9
+            PrintDoc1.Print()
+        Next
+        Enabled = True
+        loadnote.Visible = False
+        Activate()
+        BringToFront()
+        Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Prints a page with the routine viewtype names: 1 the standard form, 2 the small form, 3 the
+    ''' cut form, 4 the long form, 8 a PO_ order, 9 a web order. Another page follows while the
+    ''' routine asks for one: a form leaves Q = 0, an order moves pageNum on. A docket is printed
+    ''' copys times.
+    ''' </summary>
+    Private Sub PrintDoc1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDoc1.PrintPage
+        PrintScale = If(Type.GetType("Mono.Runtime") IsNot Nothing And Not PrintDoc1.PrintController.IsPreview, 0.72F, 1)
+        Select Case viewtype
+            Case 1 : PrintSTDformData(e)
+            Case 2 : PrintsmallformData(e)
+            Case 3 : PrintcutformData(e)
+            Case 4 : PrintlongformData(e)
+            Case 8 : printPOxml(e)
+            Case 9 : printwebxml(e)
+        End Select
+        If viewtype >= 8 Then
+            e.HasMorePages = pageNum > 1
+        Else
+            e.HasMorePages = (Q = 0)
+            If Not e.HasMorePages And copys > 1 Then copys = copys - 1 : J = 0 : pageNum = 1 : e.HasMorePages = True
+        End If
+    End Sub
+
     Public Sub printwebxml(ByVal e) ' printing xml web orders
         Dim X As Integer
         Dim L As Integer
@@ -327,6 +381,8 @@ Partial Public Class mainform
         ' On page 2 the whole order body is skipped and only the barcodes are drawn.
         If pageNum = 2 Then
             L = 100
+            RIC = 1 : ordernumber = gettextf(RIC, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
+            RIC = 1 : X2 = gettextf(RIC, textstr, "<OrderNumber>", "</OrderNumber>")
         Else
             X1 = " "
             X2 = " "
@@ -460,7 +516,7 @@ Partial Public Class mainform
                     Rub = gettextf(X, X1, "<ItemSKU>", "</ItemSKU>")  ' part number
                     PrintText(e, Rub, 60, Y)
                     Rub = gettextf(X, X1, "<ItemName>", "</ItemName>")  ' description
-                    PrintText(e, Rub, 120, Y)
+                    PrintText(e, Rub, 150, Y)
                     X = 1
                     Rub = gettextf(X, X1, "<ItemPriceExclGST>", "</ItemPriceExclGST>") : parthead = Format(Val(Rub), "0.0000")
                     PrintText(e, parthead, 750, Y, False) ' total
@@ -521,6 +577,104 @@ Partial Public Class mainform
         Exit Sub
 ' Any error after On Error GoTo L1 lands here. pageNum is set to 0 as at a normal finish.
 L1:     ' error in xml file
+        MsgBox(" Error in document " & Str(Err.Number) & Err.Description)
+        pageNum = 0
+    End Sub
+
+    ''' <summary>
+    ''' Prints a GS1 purchase order (a PO_ file) from the tags getxml reads, as printwebxml prints a
+    ''' web order: the order number and delivery date, the bill-to party, each line's quantity, item
+    ''' codes, net price and amount, the order total and instructions, then the order and invoice
+    ''' barcodes, on a page of their own when the body ends past 850.
+    ''' </summary>
+    Public Sub printPOxml(ByVal e)
+        Dim X As Integer
+        Dim Y As Integer
+        Dim RIC As Integer
+        Dim X1 As String
+        Dim coline As String
+        Dim orderno As String
+        RIC = InStr(textstr, "<orderIdentification>")
+        orderno = gettextf(RIC, textstr, "<uniqueCreatorIdentification>", "</uniqueCreatorIdentification>")
+        If pageNum <> 2 Then
+            On Error GoTo L1
+            PForeColor = Color.Black
+            PrintTopBox(e, "XML ORDER " & xmlName & " / INVOICE " & Pre & InvNumber.ToString, 0)
+            PFontName = "times new roman"
+            PFontBold = False : PFontItalic = False : PFontUnderline = False
+            PFontSize = 10
+            PDrawWidth = 0.25
+            Y = 105
+            PrintLine(e, 0, Y, 765, Y)
+            Y = Y + 5
+            PrintText(e, "ORDER No. " & orderno, 10, Y)
+            coline = gettextf(RIC, textstr, "<requestedDeliveryDate>", "</requestedDeliveryDate>")
+            X = 1
+            PrintText(e, "Delivery Date : " & gettextf(X, coline, "<date>", "</date>"), 300, Y)
+            Y = Y + 20
+            PrintLine(e, 0, Y, 765, Y)
+            Y = Y + 20
+            X = 1 : coline = gettextf(X, textstr, "<billTo>", "</billTo>")
+            PrintText(e, "Bill To:   ", 10, Y)
+            X = 1 : PrintText(e, "GLN " & gettextf(X, coline, "<gln>", "</gln>"), 400, Y)
+            ' The party values in turn: the branch, name, address, phone and fax.
+            X = 1
+            Do
+                X1 = gettextf(X, coline, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
+                If X = 0 Then Exit Do
+                Y = Y + 15
+                PrintText(e, X1.Replace("&amp;", "&"), 10, Y)
+            Loop
+            Y = Y + 25
+            PrintLine(e, 0, Y, 765, Y)
+            Y = Y + 5
+            PFontSize = 8
+            PrintText(e, "Qty. ", 10, Y)
+            PrintText(e, "Buyer Code ", 60, Y)
+            PrintText(e, "Supplier Code ", 250, Y)
+            PrintText(e, "Net Price", 650, Y, False)
+            PrintText(e, "Net Amount", 750, Y, False)
+            Y = Y + 15
+            PrintLine(e, 0, Y, 765, Y)
+            Y = Y + 10
+            RIC = 1
+            Do
+                X1 = gettextf(RIC, textstr, "<multiShipmentOrderLineItem", "</multiShipmentOrderLineItem")
+                If Trim(X1) = "" Then Exit Do
+                X = 1 : PrintText(e, gettextf(X, X1, "<value>", "</value>"), 10, Y)
+                X = 1 : PrintText(e, gettextf(X, X1, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>"), 60, Y)
+                PrintText(e, gettextf(X, X1, "<additionalTradeItemIdentificationValue>", "</additionalTradeItemIdentificationValue>"), 250, Y)
+                X = 1 : coline = gettextf(X, X1, "<netPrice>", "</netPrice>")
+                X = 1 : PrintText(e, Format(Val(gettextf(X, coline, "<monetaryAmount>", "</monetaryAmount>")), "0.00"), 650, Y, False)
+                X = 1 : coline = gettextf(X, X1, "<netAmount>", "</netAmount>")
+                X = 1 : PrintText(e, Format(Val(gettextf(X, coline, "<monetaryAmount>", "</monetaryAmount>")), "0.00"), 750, Y, False)
+                Y = Y + 15
+            Loop
+            PrintLine(e, 0, Y, 765, Y)
+            Y = Y + 20
+            X = 1 : coline = gettextf(X, textstr, "<totalMonetaryAmountOfOrder>", "</totalMonetaryAmountOfOrder>")
+            X = 1 : PrintText(e, "Order Total =   " & Format(Val(gettextf(X, coline, "<monetaryAmount>", "</monetaryAmount>")), "c"), 750, Y, False)
+            ' The line and order instructions.
+            X = 1
+            Do
+                X1 = gettextf(X, textstr, "<longText>", "</longText>")
+                If X = 0 Then Exit Do
+                Y = Y + 15
+                PrintText(e, X1, 10, Y)
+            Loop
+            Y = Y + 15
+            If Y > 850 Then
+                pageNum = pageNum + 1
+                Exit Sub
+            End If
+        End If
+        C1BarCode1.Text = Trim(orderno)
+        PrintImage(e, C1BarCode1.GetImage(Imaging.ImageFormat.Bmp), 10, 900, 280, 60)
+        C1BarCode1.Text = IvTopRec0.IPre0 & Trim(IvTopRec0.recordnum0)
+        PrintImage(e, C1BarCode1.GetImage(Imaging.ImageFormat.Bmp), 485, 900, 280, 60)
+        pageNum = 0
+        Exit Sub
+L1:
         MsgBox(" Error in document " & Str(Err.Number) & Err.Description)
         pageNum = 0
     End Sub

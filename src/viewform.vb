@@ -6,6 +6,9 @@ Public Class viewform
     Inherits System.Windows.Forms.Form
 
     Private ReadOnly preview As New PrintPreviewControl
+    ' The document's own print controller, put back on closing: Mono's preview leaves its own in
+    ' place, and the document's later prints would go to the preview instead of the printer.
+    Private printController As System.Drawing.Printing.PrintController
 
     Public Sub New()
         Text = "View Order"
@@ -19,8 +22,11 @@ Public Class viewform
     Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
         MyBase.OnVisibleChanged(e)
         If Visible Then
+            printController = mainform.PrintDoc1.PrintController
             preview.Document = mainform.PrintDoc1
             preview.InvalidatePreview()
+        Else
+            mainform.PrintDoc1.PrintController = printController
         End If
     End Sub
 End Class

@@ -77,8 +77,20 @@ Public Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    ' The pages View Order previewed.
+    Public Previewed As New List(Of Bitmap)
+
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If TypeOf f Is Global.xmlToInv.viewform AndAlso f.Visible Then
+                ' Its preview's document drawn again as a preview control draws it.
+                Dim doc As System.Drawing.Printing.PrintDocument = f.Controls.OfType(Of PrintPreviewControl).First.Document
+                Dim pages As New System.Drawing.Printing.PreviewPrintController
+                doc.PrintController = pages
+                doc.Print()
+                Previewed.AddRange(pages.GetPreviewPageInfo.Select(Function(page) New Bitmap(page.Image)))
+                f.Close()
+            End If
             If f.Modal AndAlso Not TypeOf f Is Global.xmlToInv.viewform Then
                 ' Mono's message box draws its text itself and keeps it in a field of its own.
                 Dim text As String = String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text).Concat(
