@@ -27,6 +27,32 @@ Partial Public Class mainform
         saveone("xmlUtilfil.fil", 0, 1, 33, utln)
     End Sub
 
+    Private Sub pntCk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles pntCk.CheckedChanged
+        xmlUtilfil0.printord0 = If(pntCk.Checked, "1", "0")
+        saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+    End Sub
+
+    Private Sub KillCk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles KillCk.CheckedChanged
+        xmlUtilfil0.killord0 = If(KillCk.Checked, "1", "0")
+        saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+    End Sub
+
+    Private Sub OptCk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCk1.CheckedChanged, OptCk2.CheckedChanged, OptCk3.CheckedChanged
+        ' The radio being cleared fires too, so all three are written from the window each time.
+        xmlUtilfil0.Invtyp0 = If(OptCk1.Checked, "1", "0")
+        xmlUtilfil0.Jobtyp0 = If(OptCk2.Checked, "1", "0")
+        xmlUtilfil0.Qottyp0 = If(OptCk3.Checked, "1", "0")
+        saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+    End Sub
+
+    Private Sub prefixBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles prefixBox.Leave
+        ' As the stock file: a blank prefix is not saved.
+        If Trim(prefixBox.Text) <> "" Then
+            xmlUtilfil0.xmlPrefix0 = prefixBox.Text
+            saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+        End If
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' If ftpsync.exe cannot start, control jumps to L0, so the refresh hint appears only after
         ' a launch that succeeded.
