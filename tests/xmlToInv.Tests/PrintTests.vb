@@ -2,7 +2,7 @@ Imports System.Drawing.Printing
 
 ''' <summary>Printing on the PDF printer (CUPS with cups-pdf): orders, dockets and the preview.</summary>
 Public Class PrintTests
-    Private Shared ReadOnly PdfDir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+    Private Shared ReadOnly PdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     Private Shared Function Company() As String
         Dim dir As String = Ui.NewCompany()
