@@ -3,11 +3,7 @@ Public Class ButtonTests
     Private Const FtpSync As String = "/Program Files (x86)/Ipswitch/WS_FTP 12/ftpsync.exe"
 
     Private Shared Function Company() As String
-        Dim dir As String = Ui.NewCompany()
-        Ui.Answers.Clear()
-        Ui.Shown.Clear()
-        Ui.Answers.Enqueue(DialogResult.OK) ' the new sales file
-        Ui.PutOrder(dir, "WEB10045.XML")
+        Dim dir As String = Ui.Company("WEB10045.XML")
         Ui.PutOrder(dir, "OLD1.XML", "<a/>")
         Return dir
     End Function

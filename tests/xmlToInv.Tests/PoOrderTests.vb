@@ -4,15 +4,6 @@ Imports System.Xml.Linq
 Public Class PoOrderTests
     Private Const Order As String = "PO_0412-55871.XML"
 
-    Private Shared Function Company() As String
-        Dim dir As String = Ui.NewCompany()
-        Ui.Answers.Clear()
-        Ui.Shown.Clear()
-        Ui.Answers.Enqueue(DialogResult.OK) ' the new sales file
-        Ui.PutOrder(dir, Order)
-        Return dir
-    End Function
-
     Private Shared Function Part(ByVal rec As Integer) As Partrec
         rwmod.LOADpartFile("A.Pbr", partarayENDI, 448)
         Return part0(rec)
@@ -20,7 +11,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub MakeInvoiceFromPurchaseOrder()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.Press("makeBut", Order)
         Assert.Single(Ui.Shown) ' the new sales file, and nothing else
 
@@ -64,7 +55,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub UnmatchedBranchFallsBackToAccountOneWithTheBranchCode()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order)).Replace("0412-55871", "0999-55871"))
         Ui.Answers.Enqueue("1")
         Ui.Press("makeBut", Order)
@@ -80,7 +71,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub PriceMoreThanACentOffTakesTheStockPrice()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order)).Replace(">20.00<", ">19.98<").Replace(">110.00<", ">110.005<"))
         Ui.Press("makeBut", Order)
         Assert.Single(Ui.Shown, Function(s) s.Contains("Pricing in Invoice Number A1 May be Wrong"))
@@ -92,7 +83,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub QuoteMovesNoStock()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.Patch(dir, "xmlUtilfil.fil", 0, "001")
         Ui.Press("makeBut", Order)
         rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
@@ -105,7 +96,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub FullBookSavesNothing()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.Patch(dir, "AllSetup.fil", 5, "1     ")
         IO.File.WriteAllText(IO.Path.Combine(dir, "company", "Ainvtop.iv3"), Space(IvTopLn))
         Ui.Press("makeBut", Order)
@@ -120,7 +111,7 @@ Public Class PoOrderTests
 
     <Fact>
     Public Sub AutoDeleteRemovesTheOrder()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company(Order)
         Ui.Patch(dir, "xmlUtilfil.fil", 4, "1")
         Ui.Press("makeBut", Order)
         Assert.Equal({".keep"}, IO.Directory.GetFiles(IO.Path.Combine(dir, "company", "XML-In")).Select(Function(f) IO.Path.GetFileName(f)))

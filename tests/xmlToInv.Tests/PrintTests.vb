@@ -4,16 +4,6 @@ Imports System.Drawing.Printing
 Public Class PrintTests
     Private Shared ReadOnly PdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
-    Private Shared Function Company() As String
-        Dim dir As String = Ui.NewCompany()
-        Ui.Answers.Clear()
-        Ui.Shown.Clear()
-        Ui.Answers.Enqueue(DialogResult.OK) ' the new sales file
-        Ui.PutOrder(dir, "PO_0412-55871.XML")
-        Ui.PutOrder(dir, "WEB10045.XML")
-        Return dir
-    End Function
-
     Private Shared Function Pdfs() As String()
         IO.Directory.CreateDirectory(PdfDir)
         Return IO.Directory.GetFiles(PdfDir, "*.pdf")
@@ -43,7 +33,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintSelectedPrintsEachOrder()
-        Company()
+        Ui.Company("PO_0412-55871.XML", "WEB10045.XML")
         Dim before As String() = Pdfs()
         Ui.Press("PrintBut", "PO_0412-55871.XML", "WEB10045.XML")
         Dim pdf As String() = Printed(before, 2)
@@ -59,7 +49,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub MakeInvoicePrintsTheDocketInEachForm()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company("PO_0412-55871.XML", "WEB10045.XML")
         Ui.Patch(dir, "xmlUtilfil.fil", 5, "1")
         For form As Integer = 1 To 4
             Ui.Patch(dir, "InvSetup1.fil", 0, form.ToString)
@@ -82,7 +72,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub ViewOrderShowsTheOrderInAPreview()
-        Company()
+        Ui.Company("PO_0412-55871.XML", "WEB10045.XML")
         Ui.Previewed.Clear()
         Ui.Press("viewBut", "PO_0412-55871.XML")
         Assert.Single(Ui.Previewed)
@@ -91,7 +81,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub AutoPrintPrintsTheOrderAfterMakeInvoice()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company("PO_0412-55871.XML", "WEB10045.XML")
         Ui.Patch(dir, "xmlUtilfil.fil", 3, "1")
         Ui.Answers.Enqueue(DialogResult.Yes) ' the web customer found by e-mail
         Dim before As String() = Pdfs()
@@ -104,7 +94,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub LongWebOrderPutsTheBarcodesOnASecondPage()
-        Dim dir As String = Company()
+        Dim dir As String = Ui.Company("PO_0412-55871.XML", "WEB10045.XML")
         Dim items As String = String.Concat(Enumerable.Range(1, 45).Select(Function(n) "<InvoiceItem number=""" & n & """><ItemQty>1</ItemQty><ItemSKU>X" & n & "</ItemSKU><ItemName>Item " & n & "</ItemName><ItemPriceExclGST>1</ItemPriceExclGST></InvoiceItem>"))
         Dim text As String = IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", "WEB10045.XML"))
         Ui.PutOrder(dir, "WEB10045.XML", text.Substring(0, text.IndexOf("<InvoiceItems>")) & "<InvoiceItems>" & items & text.Substring(text.IndexOf("</InvoiceItems>")))

@@ -44,6 +44,18 @@ Public Module Ui
             End Sub)
     End Sub
 
+    ''' <summary>A fresh company with the sample orders named put into XML-In, no dialogs answered yet.</summary>
+    Public Function Company(ByVal ParamArray orders As String()) As String
+        Dim dir As String = NewCompany()
+        Answers.Clear()
+        Shown.Clear()
+        Answers.Enqueue(DialogResult.OK) ' the new sales file
+        For Each name As String In orders
+            PutOrder(dir, name)
+        Next
+        Return dir
+    End Function
+
     Public Function RepoRoot() As String
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.Directory.Exists(IO.Path.Combine(dir, "sample"))

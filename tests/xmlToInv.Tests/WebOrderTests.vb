@@ -3,11 +3,7 @@ Public Class WebOrderTests
     Private Const Order As String = "WEB10045.XML"
 
     Private Shared Function Company(Optional ByVal items As String = Nothing) As String
-        Dim dir As String = Ui.NewCompany()
-        Ui.Answers.Clear()
-        Ui.Shown.Clear()
-        Ui.Answers.Enqueue(DialogResult.OK) ' the new sales file
-        Ui.PutOrder(dir, Order)
+        Dim dir As String = Ui.Company(Order)
         If items IsNot Nothing Then
             Dim text As String = IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order))
             text = text.Substring(0, text.IndexOf("<InvoiceItems>")) & "<InvoiceItems>" & items & text.Substring(text.IndexOf("</InvoiceItems>"))
