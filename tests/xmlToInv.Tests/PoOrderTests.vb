@@ -4,11 +4,6 @@ Imports System.Xml.Linq
 Public Class PoOrderTests
     Private Const Order As String = "PO_0412-55871.XML"
 
-    Private Shared Function Part(ByVal rec As Integer) As Partrec
-        rwmod.LOADpartFile("A.Pbr", partarayENDI, 448)
-        Return part0(rec)
-    End Function
-
     <Fact>
     Public Sub MakeInvoiceFromPurchaseOrder()
         Dim dir As String = Ui.Company(Order)
@@ -25,21 +20,19 @@ Public Class PoOrderTests
         Assert.Equal("Bob Manager", Trim(IvTopRec0.contact0))
         Assert.Equal("165.00", Trim(IvTopRec0.invTotal0))
         Assert.Equal("15.00", Trim(IvTopRec0.invtaxtot0))
-        ReDim IvBot10.line0(19)
-        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
-        Assert.Equal({"HAM16", "DRL18", ""}, IvBot10.line0.Take(3).Select(Function(l) Trim(l.partnum0)))
-        Assert.Equal({"2", "1"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.Qty0)))
-        Assert.Equal({"20.00", "110.00"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.cost0)))
-        Assert.Equal({"22", "121"}, IvBot10.line0.Take(2).Select(Function(l) Trim(l.Sell0)))
+        Dim l As InvLine() = Ui.Lines()
+        Assert.Equal({"HAM16", "DRL18", ""}, l.Take(3).Select(Function(x) Trim(x.partnum0)))
+        Assert.Equal({"2", "1"}, l.Take(2).Select(Function(x) Trim(x.Qty0)))
+        Assert.Equal({"20.00", "110.00"}, l.Take(2).Select(Function(x) Trim(x.cost0)))
+        Assert.Equal({"22", "121"}, l.Take(2).Select(Function(x) Trim(x.Sell0)))
 
-        Assert.Equal(48, Val(Part(1).Stock0))
-        Assert.Equal(200, Val(Part(2).Stock0))
-        Assert.Equal(7, Val(Part(3).Stock0))
-        salefileRec0.salesmonth0 = New salerec(12) {}
-        rwmod.loadone("A" & taxyear & ".Pbs", 0, 1, 24, saleLn)
-        Assert.Equal(2, Val(salefileRec0.salesmonth0(0).partsoldQut0))
-        Assert.Equal(2, Val(salefileRec0.salesmonth0(Now.Month).partsoldQut0))
-        Assert.Equal(40, Val(salefileRec0.salesmonth0(0).partSoldEx0))
+        Assert.Equal(48, Ui.Stock(1))
+        Assert.Equal(200, Ui.Stock(2))
+        Assert.Equal(7, Ui.Stock(3))
+        Dim sales As salerec() = Ui.Sales("A" & taxyear & ".Pbs")
+        Assert.Equal(2, Val(sales(0).partsoldQut0))
+        Assert.Equal(2, Val(sales(Now.Month).partsoldQut0))
+        Assert.Equal(40, Val(sales(0).partSoldEx0))
 
         rwmod.loadone("Anamedata.bw3", 0, 2, 10, custln)
         Assert.Equal("A1", Trim(custrec0.lastinv0))
@@ -75,10 +68,9 @@ Public Class PoOrderTests
         Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order)).Replace(">20.00<", ">19.98<").Replace(">110.00<", ">110.005<"))
         Ui.Press("makeBut", Order)
         Assert.Single(Ui.Shown, Function(s) s.Contains("Pricing in Invoice Number A1 May be Wrong"))
-        ReDim IvBot10.line0(19)
-        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
-        Assert.Equal(20, Val(IvBot10.line0(0).cost0))
-        Assert.Equal("110.005", Trim(IvBot10.line0(1).cost0))
+        Dim l As InvLine() = Ui.Lines()
+        Assert.Equal(20, Val(l(0).cost0))
+        Assert.Equal("110.005", Trim(l(1).cost0))
     End Sub
 
     <Fact>
@@ -88,10 +80,8 @@ Public Class PoOrderTests
         Ui.Press("makeBut", Order)
         rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
         Assert.Equal("Q", IvTopRec0.Stat0)
-        Assert.Equal(50, Val(Part(1).Stock0))
-        salefileRec0.salesmonth0 = New salerec(12) {}
-        rwmod.loadone("A" & taxyear & ".Pbs", 0, 1, 24, saleLn)
-        Assert.Equal(0, Val(salefileRec0.salesmonth0(0).partsoldQut0))
+        Assert.Equal(50, Ui.Stock(1))
+        Assert.Equal(0, Val(Ui.Sales("A" & taxyear & ".Pbs")(0).partsoldQut0))
     End Sub
 
     <Fact>
@@ -105,7 +95,7 @@ Public Class PoOrderTests
         Assert.False(IO.File.Exists(IO.Path.Combine(dir, "company", "Ainvbot.iv4")))
         rwmod.loadone("Anamedata.bw3", 0, 2, 10, custln)
         Assert.Equal("", Trim(custrec0.lastinv0))
-        Assert.Equal(50, Val(Part(1).Stock0))
+        Assert.Equal(50, Ui.Stock(1))
         Assert.True(IO.File.Exists(IO.Path.Combine(dir, "company", "XML-In", Order)))
     End Sub
 

@@ -30,6 +30,12 @@ Public Module Ui
         IO.File.WriteAllText(IO.Path.Combine(dir, "company", "XML-In", name), text)
     End Sub
 
+    ''' <summary>Puts the sample web order into XML-In with items in place of its own.</summary>
+    Public Sub PutWebOrder(ByVal dir As String, ByVal items As String)
+        Dim text As String = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "sample", "orders", "WEB10045.XML"))
+        PutOrder(dir, "WEB10045.XML", text.Substring(0, text.IndexOf("<InvoiceItems>")) & "<InvoiceItems>" & items & text.Substring(text.IndexOf("</InvoiceItems>")))
+    End Sub
+
     ''' <summary>Opens the main window, selects the named orders and presses the button.</summary>
     Public Sub Press(ByVal button As String, ByVal ParamArray orders As String())
         Run(Sub()
@@ -54,6 +60,26 @@ Public Module Ui
             PutOrder(dir, name)
         Next
         Return dir
+    End Function
+
+    ''' <summary>Invoice 1's first-page lines in book A, read back through rwmod.</summary>
+    Public Function Lines() As InvLine()
+        ReDim IvBot10.line0(19)
+        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
+        Return IvBot10.line0
+    End Function
+
+    ''' <summary>The stock of part rec in stock file A, read back through rwmod.</summary>
+    Public Function Stock(ByVal rec As Integer) As Double
+        rwmod.LOADpartFile("A.Pbr", partarayENDI, 448)
+        Return Val(part0(rec).Stock0)
+    End Function
+
+    ''' <summary>Part 1's 13 sales entries (0 the year, 1-12 the months) in a sales file.</summary>
+    Public Function Sales(ByVal file As String) As salerec()
+        salefileRec0.salesmonth0 = New salerec(12) {}
+        rwmod.loadone(file, 0, 1, 24, saleLn)
+        Return salefileRec0.salesmonth0
     End Function
 
     Public Function RepoRoot() As String

@@ -4,23 +4,8 @@ Public Class WebOrderTests
 
     Private Shared Function Company(Optional ByVal items As String = Nothing) As String
         Dim dir As String = Ui.Company(Order)
-        If items IsNot Nothing Then
-            Dim text As String = IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", Order))
-            text = text.Substring(0, text.IndexOf("<InvoiceItems>")) & "<InvoiceItems>" & items & text.Substring(text.IndexOf("</InvoiceItems>"))
-            Ui.PutOrder(dir, Order, text)
-        End If
+        If items IsNot Nothing Then Ui.PutWebOrder(dir, items)
         Return dir
-    End Function
-
-    Private Shared Function Lines() As InvLine()
-        ReDim IvBot10.line0(19)
-        rwmod.loadone("Ainvbot.iv4", 0, 1, 21, IvbotLn)
-        Return IvBot10.line0
-    End Function
-
-    Private Shared Function Stock(ByVal rec As Integer) As Double
-        rwmod.LOADpartFile("A.Pbr", partarayENDI, 448)
-        Return Val(part0(rec).Stock0)
     End Function
 
     <Fact>
@@ -45,16 +30,14 @@ Public Class WebOrderTests
         Assert.Equal("3", Trim(IvTopRec0.Actnum0))
         Assert.Equal("0400111222", Trim(IvTopRec0.MOB0))
         Assert.Equal("Accounts - Jane", Trim(IvTopRec0.contact0))
-        Dim l As InvLine() = Lines()
+        Dim l As InvLine() = Ui.Lines()
         Assert.Equal({"HAM16", "GIFT-WRAP", ""}, l.Take(3).Select(Function(x) Trim(x.partnum0)))
         Assert.Equal({"1", ""}, l.Take(2).Select(Function(x) Trim(x.recordNum0)))
         Assert.Equal({"20", "4.55"}, l.Take(2).Select(Function(x) Trim(x.cost0)))
         Assert.Equal({"22", "5.005"}, l.Take(2).Select(Function(x) Trim(x.Sell0)))
 
-        Assert.Equal(48, Stock(1))
-        salefileRec0.salesmonth0 = New salerec(12) {}
-        rwmod.loadone("A" & taxYearF(12, 2026) & ".Pbs", 0, 1, 24, saleLn)
-        Assert.Equal(2, Val(salefileRec0.salesmonth0(12).partsoldQut0))
+        Assert.Equal(48, Ui.Stock(1))
+        Assert.Equal(2, Val(Ui.Sales("A" & taxYearF(12, 2026) & ".Pbs")(12).partsoldQut0))
         rwmod.loadone("Anamedata.bw3", 0, 3, 10, custln)
         Assert.Equal("A1", Trim(custrec0.lastinv0))
         Assert.True(IO.File.Exists(IO.Path.Combine(dir, "company", "XML-In", "WEB10045-A1.xml")))
@@ -70,7 +53,7 @@ Public Class WebOrderTests
         Ui.Press("makeBut", Order)
         rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
         Assert.Equal("2", Trim(IvTopRec0.PageLen0))
-        Assert.Equal({"X1", "X2", ""}, Lines.Take(3).Select(Function(x) Trim(x.partnum0)))
+        Assert.Equal({"X1", "X2", ""}, Ui.Lines.Take(3).Select(Function(x) Trim(x.partnum0)))
     End Sub
 
     <Fact>
@@ -78,7 +61,7 @@ Public Class WebOrderTests
         Company("<InvoiceItem number=""1""><ItemQty>0</ItemQty><ItemSKU>X1</ItemSKU><ItemName>One</ItemName><ItemPriceExclGST>12.50</ItemPriceExclGST></InvoiceItem>")
         Ui.Answers.Enqueue(DialogResult.Yes)
         Ui.Press("makeBut", Order)
-        Dim l As InvLine = Lines()(0)
+        Dim l As InvLine = Ui.Lines()(0)
         Assert.Equal("0", Trim(l.Qty0))
         Assert.Equal("12.5", Trim(l.cost0))
     End Sub
@@ -91,7 +74,7 @@ Public Class WebOrderTests
         Ui.Press("makeBut", Order)
         rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)
         Assert.Equal("J", IvTopRec0.Stat0)
-        Assert.Equal(48, Stock(1))
+        Assert.Equal(48, Ui.Stock(1))
 
         Ui.Patch(dir, "xmlUtilfil.fil", 0, "001")
         Ui.PutOrder(dir, Order)
@@ -99,7 +82,7 @@ Public Class WebOrderTests
         Ui.Press("makeBut", Order)
         rwmod.loadone("Ainvtop.iv3", 0, 2, 20, IvTopLn)
         Assert.Equal("Q", IvTopRec0.Stat0)
-        Assert.Equal(48, Stock(1))
+        Assert.Equal(48, Ui.Stock(1))
     End Sub
 
 End Class
