@@ -37,10 +37,18 @@ Partial Public Class mainform
         saveone("xmlUtilfil.fil", 0, 1, 33, utln)
     End Sub
 
-    Private Sub OptCk_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCk1.CheckedChanged, OptCk2.CheckedChanged, OptCk3.CheckedChanged
-        ' The radio being cleared fires too, so all three are written from the window each time.
+    ' Each radio writes only its own flag, as devdockCh does; the radio being cleared fires too.
+    Private Sub OptCk1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCk1.CheckedChanged
         xmlUtilfil0.Invtyp0 = If(OptCk1.Checked, "1", "0")
+        saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+    End Sub
+
+    Private Sub OptCk2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCk2.CheckedChanged
         xmlUtilfil0.Jobtyp0 = If(OptCk2.Checked, "1", "0")
+        saveone("xmlUtilfil.fil", 0, 1, 33, utln)
+    End Sub
+
+    Private Sub OptCk3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCk3.CheckedChanged
         xmlUtilfil0.Qottyp0 = If(OptCk3.Checked, "1", "0")
         saveone("xmlUtilfil.fil", 0, 1, 33, utln)
     End Sub

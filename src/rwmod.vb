@@ -74,13 +74,14 @@ OE10:
             listtofill.Items.Clear()
         End If
         Dim num1 As Integer
-        ' The pattern is trimmed as Windows does; under Mono a trailing blank matches nothing.
-        For Each foundFile As String In My.Computer.FileSystem.GetFiles(frompath1, FileIO.SearchOption.SearchTopLevelOnly, Trim(patern))
+        ' Names match the trimmed pattern in any letter case, as on Windows; Mono's own search
+        ' is case-sensitive and takes a trailing blank literally.
+        For Each foundFile As String In My.Computer.FileSystem.GetFiles(frompath1)
             num1 = foundFile.ToString.LastIndexOfAny("\/".ToCharArray)
             ' LastIndexOfAny is zero-based and Mid is one-based, so +2 starts just after the last
             ' backslash, or slash under Mono. For "C:\d\a.fil" it is at 4 and Mid from 6 gives "a.fil".
             num1 = num1 + 2
-            listtofill.Items.Add(Mid(foundFile, num1))
+            If LCase(Mid(foundFile, num1)) Like LCase(Trim(patern)) Then listtofill.Items.Add(Mid(foundFile, num1))
         Next
         listtofill.Refresh()
         Application.DoEvents()

@@ -53,15 +53,19 @@ Public Class ButtonTests
         Environment.SetEnvironmentVariable("PATH", IO.Path.GetDirectoryName(Stub("explorer")) & ":" & Environment.GetEnvironmentVariable("PATH"))
         Ui.Answers.Enqueue(DialogResult.Yes) ' the customer found by e-mail is the same
         Ui.Answers.Enqueue(DialogResult.OK) ' the files will be deleted
+        Ui.Patch(dir, "xmlUtilfil.fil", 0, "011") ' Job Card and Quote both set: the quote wins
         Ui.Run(
             Sub()
                 Dim main As mainform = Global.xmlToInv.My.MyProject.Forms.mainform
                 main.Show()
                 Application.DoEvents()
+                Assert.True(main.OptCk3.Checked)
                 main.pntCk.Checked = True
-                Assert.Equal("100100AA", Options(dir))
+                Assert.Equal("001100AA", Options(dir))
                 main.pntCk.Checked = False
                 main.KillCk.Checked = True
+                main.OptCk1.Checked = True
+                Assert.Equal("100010AA", Options(dir))
                 main.OptCk3.Checked = True
                 Assert.Equal("001010AA", Options(dir))
                 main.fileListBox1.SetSelected(main.fileListBox1.Items.IndexOf("WEB10045.XML"), True)

@@ -7,7 +7,7 @@ Public Class PoOrderTests
     <Fact>
     Public Sub MakeInvoiceFromPurchaseOrder()
         Dim dir As String = Ui.Company(Order)
-        Ui.Press("makeBut", Order)
+        Assert.Equal({"PO_0412-55871-A1.xml"}, Ui.Press("makeBut", Order))
         Assert.Single(Ui.Shown) ' the new sales file, and nothing else
 
         rwmod.loadone("Ainvtop.iv3", 0, 1, 20, IvTopLn)

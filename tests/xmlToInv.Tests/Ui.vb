@@ -36,8 +36,9 @@ Public Module Ui
         PutOrder(dir, "WEB10045.XML", text.Substring(0, text.IndexOf("<InvoiceItems>")) & "<InvoiceItems>" & items & text.Substring(text.IndexOf("</InvoiceItems>")))
     End Sub
 
-    ''' <summary>Opens the main window, selects the named orders and presses the button.</summary>
-    Public Sub Press(ByVal button As String, ByVal ParamArray orders As String())
+    ''' <summary>Opens the main window, selects the named orders and presses the button; gives ORDERS IN then.</summary>
+    Public Function Press(ByVal button As String, ByVal ParamArray orders As String()) As String()
+        Dim listed As String() = Nothing
         Run(Sub()
                 Dim main As mainform = Global.xmlToInv.My.MyProject.Forms.mainform
                 main.Show()
@@ -47,8 +48,10 @@ Public Module Ui
                 Next
                 CType(main.Controls.Find(button, True)(0), Button).PerformClick()
                 Application.DoEvents()
+                listed = main.fileListBox1.Items.Cast(Of String).ToArray
             End Sub)
-    End Sub
+        Return listed
+    End Function
 
     ''' <summary>A fresh company with the sample orders named put into XML-In, no dialogs answered yet.</summary>
     Public Function Company(ByVal ParamArray orders As String()) As String
