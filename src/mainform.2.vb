@@ -138,8 +138,8 @@ Partial Public Class mainform
             ' Both 0 and 1 fall back to account 1, whose code is overwritten in memory with the
             ' order's four-character branch prefix.
             If custnum <= 1 Then
-                custaray0(custnum).code0 = Mid$(orderno & "    ", 1, 4)
                 custnum = 1
+                custaray0(custnum).code0 = Mid$(orderno & "    ", 1, 4)
             End If
             IvTopRec0.code0 = custaray0(custnum).code0
             IvTopRec0.Actnum0 = custnum.ToString & " "

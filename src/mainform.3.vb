@@ -317,8 +317,9 @@ err:
             'finds customer
             cus = 0
 
-            ' E-mails shorter than 8 characters skip the search, and record 1 is never searched;
-            ' if no match is confirmed, the For leaves cus at custendi + 1.
+            ' E-mails shorter than 8 characters skip the search and leave cus at 0, and record 1 is
+            ' never searched; if no match is confirmed, the For leaves cus at custendi + 1. Either
+            ' way the account is asked for below.
             If Len(Trim(email0)) >= 8 Then
                 For cus = 2 To custendi
                     If LCase(Trim(custaray0(cus).email0)) = LCase(Trim(email0)) Then
@@ -326,7 +327,7 @@ err:
                     End If
                 Next 'cus
             End If
-            If cus <= custendi Then
+            If cus > 1 And cus <= custendi Then
                 Exit Do
             End If
             ' An input of 1, Cancel (empty, Val 0) or any non-number leaves the order without an
@@ -424,6 +425,11 @@ err:
 
             ' Items must be numbered 1, 2, 3 in order; the first missing number ends the list.
             ptemp = gettextf(iv, textstr, "<InvoiceItem number=" & Chr(34) & (CL + 1).ToString & Chr(34), "</InvoiceItem")
+            ' The limit is 80 lines, as for a PO_ order. The lines already read stay on the invoice.
+            If Trim(ptemp) > "" AndAlso CL >= 80 Then
+                MsgBox("Invoice Number " & Pre & InvNumber.ToString & " has more than 80 lines Please Check!")
+                Exit Do
+            End If
             If Trim(ptemp) > "" Then
                 CL = CL + 1
 
@@ -435,6 +441,7 @@ err:
                 ptemp2 = gettextf(HL, ptemp, "<ItemSKU>", "</ItemSKU>")
                 ivlist0(CL).partnum0 = Trim(ptemp2).PadRight(15)
 
+                HL = 1
                 Rub = gettextf(HL, ptemp, "<ItemName>", "</ItemName>")
                 ivlist0(CL).partname0 = Trim(Rub).PadRight(45)
 

@@ -77,7 +77,7 @@ Partial Public Class mainform
         If IvTopRec0.Stat0 = "Q" Then ivname = "Quote" : Rub = "Quotation"
 
         If IvTopRec0.Stat0 = "Q" And Val(CompSetup0.Proforma0) = 1 Then
-            If MsgBox("Yes = PRINT AS PRO-FORMA INVOICE " & vbCr & "No  = PRINT AS QUOTE", vbQuestion + vbYesNo + vbCritical) = vbYes Then
+            If MsgBox("Yes = PRINT AS PRO-FORMA INVOICE " & vbCr & "No  = PRINT AS QUOTE", vbQuestion + vbYesNo) = vbYes Then
                 ivname = "Pro-Forma"
                 Rub = "Pro-Forma Invoice"
             End If
@@ -126,7 +126,9 @@ Partial Public Class mainform
             If Rub = "Pick Slip" Or Rub = "Delivery Docket" Then
                 Left = 130
                 top = 485
-                PrintImage(e, C1BarCode1.GetImage(Imaging.ImageFormat.Bmp), top, Left, 280, 60) 'xml Order
+                Using barcode As Image = C1BarCode1.GetImage(Imaging.ImageFormat.Bmp)
+                    PrintImage(e, barcode, top, Left, 280, 60) 'xml Order
+                End Using
             End If
         End If
 

@@ -438,6 +438,7 @@ l:
                 PrintText(e, "Signature    ", 180, 862, True)
             End If
             PFontBold = False : PFontItalic = False
+            pageNum = 0
             Exit Sub
 
 

@@ -287,9 +287,12 @@ Partial Public Class mainform
             ' loading data file
             xmlName = BCaseF(Mid(fname, 1, Len(fname) - 4))
             ' This is set before the read so that, under On Error Resume Next, a failed read
-            ' leaves " " rather than the previous file's text.
+            ' leaves " " rather than the previous file's text. A file that can't be read is
+            ' named and not shown.
             textstr = " "
+            Err.Clear()
             textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & fname)
+            If Err.Number <> 0 Then MsgBox(NetPath & filefolder & fname & " could not be read " & Str(Err.Number) & " - " & Err.Description) : Continue For
             Pre = " "
             ' Numbering and totals are cleared so that each view starts from zero.
             InvNumber = 0
@@ -330,7 +333,9 @@ Partial Public Class mainform
             fname = fileListBox1.Items(idx).ToString
             xmlName = BCaseF(Mid(fname, 1, Len(fname) - 4))
             textstr = " "
+            Err.Clear()
             textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & fname)
+            If Err.Number <> 0 Then MsgBox(NetPath & filefolder & fname & " could not be read " & Str(Err.Number) & " - " & Err.Description) : Continue For
             ' Each order prints as View Order shows it, from cleared numbers and totals.
             Pre = " " : InvNumber = 0 : J = 0 : I = 0 : pageNum = 1
             temptot = 0 : tot = 0 : subtot = 0 : Gtot = 0
@@ -515,6 +520,7 @@ Partial Public Class mainform
                     X = 1
                     Rub = gettextf(X, X1, "<ItemSKU>", "</ItemSKU>")  ' part number
                     PrintText(e, Rub, 60, Y)
+                    X = 1
                     Rub = gettextf(X, X1, "<ItemName>", "</ItemName>")  ' description
                     PrintText(e, Rub, 150, Y)
                     X = 1

@@ -255,8 +255,11 @@ Partial Public Class mainform
             ' before BCaseF.
             xmlName = BCaseF(Mid(stringnum, 1, Len(stringnum) - 4))
             textstr = " " 'clear string buffer
-            ' The whole file is read into textstr before either parser is called.
+            ' The whole file is read into textstr before either parser is called. A file that
+            ' can't be read is named and skipped.
+            Err.Clear()
             textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & stringnum)
+            If Err.Number <> 0 Then MsgBox(NetPath & filefolder & stringnum & " could not be read " & Str(Err.Number) & " - " & Err.Description) : Continue For
             ' Names starting with PO_ in any case go to getxml; every other file goes to
             ' getWebXml.
             If UCase(Mid(xmlName, 1, 3)) = "PO_" Then

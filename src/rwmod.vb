@@ -92,9 +92,9 @@ OE10:
              MsgBoxResult.Cancel Then
             Application.Exit()
         End If
-        ' Unless the user cancels, the folder is created and Resume Next carries on after the
-        ' failing statement. If GetFiles failed, the list stays as it was after clearing.
-        MkDir(frompath1)
+        ' Unless the user cancels, the folder is created when missing and Resume Next carries on
+        ' after the failing statement. If GetFiles failed, the list stays as it was after clearing.
+        IO.Directory.CreateDirectory(frompath1)
         Resume Next
     End Sub
 
@@ -388,8 +388,9 @@ OE10:
         End If
         sprice = Val(invLinedata0.Sell0)
         totexgst = GetTaxF(Val(invLinedata0.cost0), sprice, Val(invLinedata0.tax0), Val(invLinedata0.TaxBeforMarkup0))
-        ' Rounded to between two and four decimals, for example 1.23456 becomes 1.2346.
-        totexgst = Val(Format((sprice - totexgst) * Val(invLinedata0.Qty0), "0.00##"))
+        ' Rounded to between two and four decimals, for example 1.23456 becomes 1.2346. Like the
+        ' sold value, it counts the linked units, qtp.
+        totexgst = Val(Format((sprice - totexgst) * qtp, "0.00##"))
         yeartouse = taxYearF(monthin, yearin)
         salls = Trim(invLinedata0.FileName0) & yeartouse.ToString & ".Pbs"
 
@@ -438,7 +439,7 @@ OE10:
                 If Val(invPartrectemp.Musthave0) = 1 And musthaveCk = 1 Then
                     If Val(invPartrectemp.Stock0) < qtp Then
                         ' The file is closed while the dialog waits so other workstations are not
-                        ' locked out, then reopened before the write.
+                        ' locked out, then reopened and the part read again before the write.
                         FileClose(1)
                         ' This message is only a warning; the stock is still reduced below.
                         MsgBox("The Must have Stock option was Ticked and this item does not have enough stock!" & vbCr _
@@ -447,6 +448,7 @@ OE10:
                                MsgBoxStyle.Exclamation)
 
                         FileOpen(1, NetPath & salls, OpenMode.Random, , OpenShare.LockReadWrite, 448)
+                        FileGet(1, invPartrectemp, CInt(Val(invLinedata0.recordNum0)))
                     End If
                 End If
                 invPartrectemp.Stock0 = (Val(invPartrectemp.Stock0) - qtp).ToString

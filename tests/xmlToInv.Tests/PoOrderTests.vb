@@ -33,6 +33,12 @@ Public Class PoOrderTests
         Assert.Equal(2, Val(sales(0).partsoldQut0))
         Assert.Equal(2, Val(sales(Now.Month).partsoldQut0))
         Assert.Equal(40, Val(sales(0).partSoldEx0))
+        ' A linked line, 2 packs of 6, counts 12 units ex tax as in the sold value.
+        Dim linked As InvLine = l(0)
+        linked.linkQty0 = "6"
+        rwmod.AdjustStockAndSales(0, linked, "N", Now.Month, Now.Year, 0)
+        sales = Ui.Sales("A" & taxyear & ".Pbs")
+        Assert.Equal({44 + 264, 40 + 240}, {Val(sales(0).partsold0), Val(sales(0).partSoldEx0)})
 
         rwmod.loadone("Anamedata.bw3", 0, 2, 10, custln)
         Assert.Equal("A1", Trim(custrec0.lastinv0))
@@ -60,6 +66,15 @@ Public Class PoOrderTests
         Assert.Equal("30", Trim(IvTopRec0.term0))
         rwmod.loadone("Anamedata.bw3", 0, 1, 10, custln)
         Assert.Equal("A1", Trim(custrec0.lastinv0))
+
+        ' Cancel (nothing entered), then carry on: account 1 again, with this order's branch.
+        Ui.PutOrder(dir, Order, IO.File.ReadAllText(IO.Path.Combine(dir, "company", "XML-In", "PO_0412-55871-A1.xml")).Replace("0999-55871", "0888-55871"))
+        Ui.Answers.Enqueue("")
+        Ui.Answers.Enqueue(DialogResult.No)
+        Ui.Press("makeBut", Order)
+        Assert.Contains(Ui.Shown, Function(s) s.Contains("DO YOU WISH TO STOP MAKING INVOICES"))
+        rwmod.loadone("Ainvtop.iv3", 0, 2, 20, IvTopLn)
+        Assert.Equal("1|0888", Trim(IvTopRec0.Actnum0) & "|" & Trim(IvTopRec0.code0))
     End Sub
 
     <Fact>
