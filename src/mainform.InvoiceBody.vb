@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports C1.Win.C1BarCode
-Imports RareFind.DigitalDocumentCreation
 
 
 Partial Public Class mainform

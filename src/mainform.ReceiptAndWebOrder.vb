@@ -1,6 +1,3 @@
-Imports RareFind.DigitalDocumentCreation
-Imports RareFind.DigitalDocumentCreation.Document
-
 Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 

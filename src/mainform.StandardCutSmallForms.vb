@@ -3,7 +3,6 @@ Imports System.Drawing.Printing
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports Microsoft.VisualBasic
-Imports RareFind.DigitalDocumentCreation
 
 Partial Public Class mainform
     Inherits System.Windows.Forms.Form
