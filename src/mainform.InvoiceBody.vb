@@ -109,13 +109,13 @@ Partial Public Class mainform
         ' Saved before drawing, so the stamped date and print status persist.
         saveInvoice(IvTopRec0.IPre0, CInt(Val(IvTopRec0.recordnum0)))
 
-        Dim top As Integer
-        Dim Left As Integer
+        Dim L As Integer
+        Dim T As Integer
 
         If Val(CompSetup0.TwoAddress0) = 1 Then
-            print2address(e, Left, top)
+            print2address(e, T, L)
         Else
-            print1address(e, Left, top)
+            print1address(e, T, L)
         End If
 
         If Val(CompSetup0.useXML20) = 1 Then
@@ -123,10 +123,10 @@ Partial Public Class mainform
 
             ' Rub still holds the title set by InvoiceStatus for P = 1 or P = 2.
             If Rub = "Pick Slip" Or Rub = "Delivery Docket" Then
-                Left = 130
-                top = 485
+                T = 130
+                L = 485
                 Using barcode As Image = C1BarCode1.GetImage(Imaging.ImageFormat.Bmp)
-                    PrintImage(e, barcode, top, Left, 280, 60) 'xml Order
+                    PrintImage(e, barcode, L, T, 280, 60) 'xml Order
                 End Using
             End If
         End If
@@ -150,18 +150,18 @@ Partial Public Class mainform
 
         PFontSize = 10
 
-        ' Left holds the vertical position of the current item line, starting below the headings
+        ' T holds the vertical position of the current item line, starting below the headings
         ' at 360.
-        Left = 395
+        T = 395
 
-        Dim charCount As Integer
+        Dim descWidth As Integer
 
         ' And binds tighter than Or. The narrower 385 width applies when retail is printed for a
         ' non-"R" rate, when bins are printed, or on pick slips.
         If IvTopRec0.rate0 <> "R" And CompSetup0.Printretail0 = "1" Or CompSetup0.PrintBin0 = "1" Or P = 2 Then
-            charCount = 385
+            descWidth = 385
         Else
-            charCount = 485
+            descWidth = 485
         End If
 
         Dim partnum2 As String
@@ -182,8 +182,8 @@ Partial Public Class mainform
             End If
 
             If CompSetup0.noPrintQty0 <> "1" Then
-                PrintText(e, ivlist0(J).Qty0, 620, Left, False)
-                PrintText(e, ivlist0(J).Qty0, 750, Left, False)
+                PrintText(e, ivlist0(J).Qty0, 620, T, False)
+                PrintText(e, ivlist0(J).Qty0, 750, T, False)
             End If
 
             partnum2 = Trim(ivlist0(J).partnum0)
@@ -206,10 +206,10 @@ Partial Public Class mainform
             If CompSetup0.printNoPart0 = "1" Then
                 If Trim(ivlist0(J).FileName0) <> "" Or Mid(ivlist0(J).partnum0, 1, 1) = ">" Then
                     Rub = RTrim(ivlist0(J).partname0)
-                    TextLongprint(e, Rub, charCount, 80, Left, 2, 11, 0)
+                    TextLongprint(e, Rub, descWidth, 80, T, 2, 11, 0)
                 Else
                     Rub = RTrim(ivlist0(J).partnum0 & ivlist0(J).partname0)
-                    TextLongprint(e, Rub, charCount, 80, Left, 2, 11, 0)
+                    TextLongprint(e, Rub, descWidth, 80, T, 2, 11, 0)
                 End If
             Else
                 If Trim(ivlist0(J).FileName0) <> "" Or Mid(ivlist0(J).partnum0, 1, 1) = ">" Then
@@ -217,21 +217,21 @@ Partial Public Class mainform
                     ' The description column starts at 180, which is 80 + 100. A part number 100
                     ' or wider would overlap it, so it falls back to the inline layout.
                     If CompSetup0.ColumnPart0 = "1" And (TextWidth(e, RTrim(partnum2)) < 100) Then
-                        PrintText(e, partnum2, 80, Left, True)
-                        TextLongprint(e, RTrim(ivlist0(J).partname0), charCount - 100, 180, Left, 2, 11, 0)
+                        PrintText(e, partnum2, 80, T, True)
+                        TextLongprint(e, RTrim(ivlist0(J).partname0), descWidth - 100, 180, T, 2, 11, 0)
                     Else
                         Rub = RTrim(partnum2 & "  " & ivlist0(J).partname0)
-                        TextLongprint(e, Rub, charCount, 80, Left, 2, 11, 180)
+                        TextLongprint(e, Rub, descWidth, 80, T, 2, 11, 180)
 
                     End If
                 Else
                     Rub = RTrim(ivlist0(J).partnum0 & ivlist0(J).partname0)
-                    TextLongprint(e, Rub, charCount, 80, Left, 2, 11, 0)
+                    TextLongprint(e, Rub, descWidth, 80, T, 2, 11, 0)
                 End If
             End If
             PFontBold = False
 
-            Left = Left + 3
+            T = T + 3
 
             printCond = 0
 
@@ -249,7 +249,7 @@ Partial Public Class mainform
             If viewtype <> 2 Then
 
                 'New Page section
-                If printCond = 1 And Left > bottom - 148 And J >= CInt(Val(IvTopRec0.PageLen0)) Then
+                If printCond = 1 And T > bottom - 148 And J >= CInt(Val(IvTopRec0.PageLen0)) Then
 
                     PrintText(e, "Page" & Str(pageNum), 765, 185, False)
                     ' Setting bottom to 0 before returning early is what tells a page break apart
@@ -261,7 +261,7 @@ Partial Public Class mainform
             End If
 
             ' A page break happens only while lines remain, so the last line may run past bottom.
-            If Left > bottom And J < CInt(Val(IvTopRec0.PageLen0)) Then
+            If T > bottom And J < CInt(Val(IvTopRec0.PageLen0)) Then
                 PFontSize = 10
                 PrintText(e, "Page" & Str(pageNum), 765, 185, False)
                 bottom = 0
@@ -281,19 +281,19 @@ Partial Public Class mainform
 
             If J >= CInt(Val(IvTopRec0.PageLen0)) Then
 
-                Left = Left + 5
+                T = T + 5
 
-                ' The box is placed from the bottom edge. With bottom = 1000, Left becomes 1030
+                ' The box is placed from the bottom edge. With bottom = 1000, T becomes 1030
                 ' and then 850, and the 180-high box spans 850 to 1030.
-                Left = bottom + 30
+                T = bottom + 30
 
-                Left = Left - 180
+                T = T - 180
 
                 If Val(CompSetup0.printBox0) = 1 Or exportboxs = 1 Then
 
                     If Val(CompSetup0.blueBox0) = 1 Then PForeColor = Color.RoyalBlue
                     PDrawWidth = 0.8
-                    PrintRectangle(e, 15, Left, 755, 180, 0, 0)
+                    PrintRectangle(e, 15, T, 755, 180, 0, 0)
 
                 End If
 
@@ -316,18 +316,18 @@ Partial Public Class mainform
 
                 Rub = Trim(CompSetup0.condition0)
 
-                PrintText(e, Rub, 390 - Twidth / 2, Left, True)
+                PrintText(e, Rub, 390 - Twidth / 2, T, True)
 
                 PFontSize = 8
 
                 PFontBold = False
-                Left = Left + 24
+                T = T + 24
 
                 loadfiletext("condition.fil", Rub, 0)
 
                 PFontName = "Courier New"
 
-                TextLongprint(e, Rub, 735, 30, Left - 5, 12, 12, 0)
+                TextLongprint(e, Rub, 735, 30, T - 5, 12, 12, 0)
 
                 PFontName = "Times New Roman"
 

@@ -4,15 +4,15 @@ Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
     Public Sub PrintsmallformData(ByVal e) ' printing small form
-        Dim Provv As String
-        ' Provv is passed as the form name, so the "Statement" test in the box routines never
-        ' matches here.
-        Provv = " " ' no returned duplicate provision
+        Dim ivname As String
+        ' ivname is still " " when the boxes are drawn, so the "Statement" test in the box routines
+        ' never matches here.
+        ivname = " "
         If Val(CompSetup0.printLhead0) = 1 Or exportboxs = 1 Then
             PrintLetterhead(e)
         End If
         If Val(CompSetup0.printBox0) = 1 Or exportboxs = 1 Then
-            PrintsmallformBoxs(e, Provv)
+            PrintsmallformBoxs(e, ivname)
         Else
             ' Without the printed boxes, a single ruled line still splits the two address blocks.
             If Val(CompSetup0.TwoAddress0) = 1 Then ' draw Line
@@ -30,7 +30,7 @@ Partial Public Class mainform
         PFontItalic = False
         PFontUnderline = False
         PForeColor = Color.Black
-        InvoiceStatus(Provv)
+        InvoiceStatus(ivname)
         Dim Z As Integer
         Dim RIC As Integer
         Dim Txt As String
@@ -39,7 +39,7 @@ Partial Public Class mainform
         ' from the box's left edge.
         PrintText(e, Rub, Val(HEAD0(1).width0) + ((250 - Z) / 2), CInt(Val(HEAD0(1).height0)) + 5)
         Q = 665
-        printinvoicebody(e, Provv, Q)
+        printinvoicebody(e, ivname, Q)
         ' Q is handed to printinvoicebody set to the body limit. Q = 0 afterward is taken as an
         ' unfinished invoice: pageNum is advanced and the footer waits for a later page.
         If Q = 0 Then
@@ -175,11 +175,11 @@ Partial Public Class mainform
         PForeColor = Color.Black
     End Sub
     Public Sub PrintlongformData(ByVal e) ' printing long form
-        Dim Provv As String
-        Provv = " " ' no returned duplicate provision
+        Dim ivname As String
+        ivname = " "
         If Val(CompSetup0.printLhead0) = 1 Or exportboxs = 1 Then PrintLetterhead(e)
         If Val(CompSetup0.printBox0) = 1 Or exportboxs = 1 Then
-            PrintlongformBoxs(e, Provv)
+            PrintlongformBoxs(e, ivname)
         Else
             If Val(CompSetup0.TwoAddress0) = 1 Then
                 PDrawWidth = 0.8
@@ -196,7 +196,7 @@ Partial Public Class mainform
         PFontItalic = False
         PFontUnderline = False
         PForeColor = Color.Black
-        InvoiceStatus(Provv)
+        InvoiceStatus(ivname)
         Dim Z As Integer
         Dim RIC As Integer
         Z = TextWidth(e, Rub)
@@ -204,7 +204,7 @@ Partial Public Class mainform
         ' The long form allows the body down to 970 against 665 on the small form. Its footer
         ' starts at 1005, just under the 1000 box edge.
         Q = 970
-        printinvoicebody(e, Provv, Q)
+        printinvoicebody(e, ivname, Q)
         If Q = 0 Then
             pageNum = pageNum + 1
         Else

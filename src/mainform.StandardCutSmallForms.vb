@@ -8,60 +8,60 @@ Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
     Private Sub print1address(ByVal e As Object, ByRef T As Integer, ByRef L As Integer)
-        Dim P As String
+        Dim Txt As String
         L = 5 : T = 225
         PFontSize = 12
         PFontName = "Times New Roman"
         PFontBold = False : PFontItalic = False
         T = T + 5
-        P = "To: "
-        PrintText(e, P, 65, T, True)
+        Txt = "To: "
+        PrintText(e, Txt, 65, T, True)
         If Trim(IvTopRec0.first0) = "" Then
-            P = Trim(IvTopRec0.name0)
-            PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.name0)
+            PrintText(e, Txt, 100, T, True)
         Else
-            P = Trim(IvTopRec0.first0) & "  " & Trim(IvTopRec0.name0)
-            PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.first0) & "  " & Trim(IvTopRec0.name0)
+            PrintText(e, Txt, 100, T, True)
         End If
         If Trim(IvTopRec0.contact0) <> "" Then
             T = T + 18
-            P = Trim(IvTopRec0.contact0)
-            PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.contact0)
+            PrintText(e, Txt, 100, T, True)
         End If
         T = T + 18
         ' A zero add2tag0 prints the postal address. Anything else prints the D-prefixed delivery
         ' address.
         If Val(IvTopRec0.add2tag0) = 0 Then
-            P = Trim(IvTopRec0.add0)
-            PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.add0)
+            PrintText(e, Txt, 100, T, True)
             T = T + 18
-            P = Trim(IvTopRec0.city0)
+            Txt = Trim(IvTopRec0.city0)
             ' A city wider than 300 units pushes the postcode onto its own line at x 350.
             ' Otherwise the postcode follows the city on the same line.
-            If TextWidth(e, P) > 300 Then
-                P = Trim(IvTopRec0.city0)
-                PrintText(e, P, 100, T, True)
+            If TextWidth(e, Txt) > 300 Then
+                Txt = Trim(IvTopRec0.city0)
+                PrintText(e, Txt, 100, T, True)
                 T = T + 18
-                P = Trim(IvTopRec0.post0)
-                PrintText(e, P, 350, T, True)
+                Txt = Trim(IvTopRec0.post0)
+                PrintText(e, Txt, 350, T, True)
             Else
-                P = Trim(IvTopRec0.city0) & "  " & Trim(IvTopRec0.post0)
-                PrintText(e, P, 100, T, True)
+                Txt = Trim(IvTopRec0.city0) & "  " & Trim(IvTopRec0.post0)
+                PrintText(e, Txt, 100, T, True)
             End If
         Else
-            P = Trim(IvTopRec0.Dadd0)
-            PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.Dadd0)
+            PrintText(e, Txt, 100, T, True)
             T = T + 18
-            P = Trim(IvTopRec0.Dcity0)
-            If TextWidth(e, P) > 300 Then
-                P = Trim(IvTopRec0.Dcity0)
-                PrintText(e, P, 100, T, True)
+            Txt = Trim(IvTopRec0.Dcity0)
+            If TextWidth(e, Txt) > 300 Then
+                Txt = Trim(IvTopRec0.Dcity0)
+                PrintText(e, Txt, 100, T, True)
                 T = T + 18
-                P = Trim(IvTopRec0.Dpost0)
-                PrintText(e, P, 350, T, True)
+                Txt = Trim(IvTopRec0.Dpost0)
+                PrintText(e, Txt, 350, T, True)
             Else
-                P = Trim(IvTopRec0.Dcity0) & "  " & Trim(IvTopRec0.Dpost0)
-                PrintText(e, P, 100, T, True)
+                Txt = Trim(IvTopRec0.Dcity0) & "  " & Trim(IvTopRec0.Dpost0)
+                PrintText(e, Txt, 100, T, True)
             End If
         End If
 
@@ -71,19 +71,19 @@ Partial Public Class mainform
         L = 25
         PFontSize = 10
         If Trim(IvTopRec0.ph0) <> "" Then
-            P = "Client Ph " & Trim(IvTopRec0.ph0)
-            PrintText(e, P, L + 6, T, True)
+            Txt = "Client Ph " & Trim(IvTopRec0.ph0)
+            PrintText(e, Txt, L + 6, T, True)
             ' L only moves on when a number was printed, so a missing phone or fax leaves no gap.
             L = L + 180
         End If
         If Trim(IvTopRec0.fax0) <> "" Then
-            P = "Fax " & Trim(IvTopRec0.fax0)
-            PrintText(e, P, L, T, True)
+            Txt = "Fax " & Trim(IvTopRec0.fax0)
+            PrintText(e, Txt, L, T, True)
             L = L + 150
         End If
         If Trim(IvTopRec0.MOB0) <> "" Then
-            P = "Mob " & Trim(IvTopRec0.MOB0)
-            PrintText(e, P, L, T, True)
+            Txt = "Mob " & Trim(IvTopRec0.MOB0)
+            PrintText(e, Txt, L, T, True)
         End If
         ' The caller gets font size 11, and T and L as left by the phone row.
         PFontSize = 11
@@ -165,8 +165,8 @@ Partial Public Class mainform
     End Sub
 
     Public Sub PrintSTDformData(e As Object)
-        Dim pReseller As String
-        pReseller = " "
+        Dim ivname As String
+        ivname = " "
         ' With exportboxs = 1, the letterhead and boxes are always drawn, whatever the company
         ' setup says.
         If Val(CompSetup0.printLhead0) = 1 Or (exportboxs = 1) Then
@@ -176,7 +176,7 @@ Partial Public Class mainform
         If Val(CompSetup0.printBox0) = 1 Or (exportboxs = 1) Then
             ' The boxes are drawn before InvoiceStatus is called, so ivname here is still the
             ' single space, not "Statement".
-            PrintSTDformBoxs(e, pReseller)
+            PrintSTDformBoxs(e, ivname)
         Else
             ' When no boxes are printed, the two-address layout still gets a separator at y 256,
             ' near where the two address boxes meet (258 and 260).
@@ -196,7 +196,7 @@ Partial Public Class mainform
         PFontUnderline = False
 
         PForeColor = Color.Black
-        InvoiceStatus(pReseller)
+        InvoiceStatus(ivname)
         Dim L As Integer
         L = TextWidth(e, Rub)
         ' This centres the title in the 250-wide header box. For example, with width0 = 500 and a
@@ -206,7 +206,7 @@ Partial Public Class mainform
         ' The limit is 30 units above the bottom of the item box (367 + 478 = 845). The cut form
         ' keeps the same gap, 690 against 720.
         Q = 815
-        printinvoicebody(e, pReseller, Q)
+        printinvoicebody(e, ivname, Q)
 
         ' Q = 0 after the body call means the page continues, so only the page count moves on and
         ' no footer is printed.
@@ -244,7 +244,7 @@ Partial Public Class mainform
                     ' At E1 - 31 = 829, this sits above the footer box, which starts at 855.
                     PrintText(e, "Your Available Loyalty Points = " & Trim(custrec0.pointBAL0), 85, E1 - 31, True)
                 Else
-                    PrintText(e, "Loyalty  Points Available = " & Trim(custrec0.pointBAL0) + " + " + Trim(IvTopRec0.pointBAL0) + " This " & pReseller & " When Paid", 24, E1 - 31, True)
+                    PrintText(e, "Loyalty  Points Available = " & Trim(custrec0.pointBAL0) + " + " + Trim(IvTopRec0.pointBAL0) + " This " & ivname & " When Paid", 24, E1 - 31, True)
                 End If
                 PFontBold = False
             End If
@@ -370,14 +370,14 @@ l:
     End Sub
 
     Public Sub PrintcutformData(e As Object)
-        Dim pReseller As String
-        pReseller = " "
+        Dim ivname As String
+        ivname = " "
         If Val(CompSetup0.printLhead0) = 1 Or (exportboxs = 1) Then
             PrintLetterhead(e)
         End If
 
         If Val(CompSetup0.printBox0) = 1 Or (exportboxs = 1) Then
-            PrintcutformBoxs(e, pReseller)
+            PrintcutformBoxs(e, ivname)
         Else
             If Val(CompSetup0.TwoAddress0) = 1 Then
                 PDrawWidth = 0.8
@@ -395,13 +395,13 @@ l:
         PFontUnderline = False
 
         PForeColor = Color.Black
-        InvoiceStatus(pReseller)
+        InvoiceStatus(ivname)
         Dim L As Integer
         L = TextWidth(e, Rub)
         PrintText(e, Rub, Val(HEAD0(1).width0) + (250 - L) / 2, CInt(Val(HEAD0(1).height0)) + 5, True)
 
         Q = 690
-        printinvoicebody(e, pReseller, Q)
+        printinvoicebody(e, ivname, Q)
 
         If Q = 0 Then
             pageNum = pageNum + 1
@@ -424,7 +424,7 @@ l:
                 Rub = IvTopRec0.IPre0 & Trim(IvTopRec0.recordnum0) & datedash0 & Mid(dateyear0, 3, 2) & datemonth0 & dateday0
             End If
 
-            PrintText(e, pReseller & " No. = " & Rub & "     Account No. = " & Trim(IvTopRec0.Actnum0), 18, E1, True)
+            PrintText(e, ivname & " No. = " & Rub & "     Account No. = " & Trim(IvTopRec0.Actnum0), 18, E1, True)
             PrintText(e, "Account Name = " & IvTopRec0.name0, 18, E1 + 15, True)
 
             PFontBold = True : E1 = 846 : PFontSize = 10
