@@ -52,25 +52,24 @@ Partial Public Class mainform
             IvTopRec0.MOB0 = Rub      'store GLN but not used yet ready for future compatibility.
 
             num = 1
-            Dim AddX(6) As String
-            Dim niddex As Integer
-            niddex = 0
+            Dim partyNum As Integer
+            partyNum = 0
 
             While num <> 0
                 Rub = gettextf(num, coline, "<additionalPartyIdentificationValue>", "</additionalPartyIdentificationValue>")
                 'This gets the name and address for mailing
                 Rub = Rub.Replace("&amp;", "&")
-                ' niddex counts each party value in billTo: 2 is the name, 3 the address, 4 the
+                ' partyNum counts each party value in billTo: 2 is the name, 3 the address, 4 the
                 ' phone, 5 the fax. Any others are ignored.
-                niddex = niddex + 1
-                If niddex = 2 Then
+                partyNum = partyNum + 1
+                If partyNum = 2 Then
                     IvTopRec0.name0 = Rub
                 End If
 
 
                 'huge assumption
                 'address is 3 lines long
-                If niddex = 3 Then
+                If partyNum = 3 Then
                     ' The address is split at the last space within its first 50 characters. An
                     ' address shorter than 50 breaks at the padding, so it stays whole in add0 and
                     ' city0 is blank.
@@ -82,7 +81,7 @@ Partial Public Class mainform
                     IvTopRec0.city0 = Mid$(Rub & Space(90), H + 1, 40)
                 End If
                 'assume delivery address is the same as the normal
-                If niddex = 3 Then
+                If partyNum = 3 Then
                     ' The delivery address gets the same split as the billing address.
                     IvTopRec0.Dadd0 = Mid$(Rub & Space(50), 1, 50) 'some addresses are long truncation needed to fit the screen
                     H = IvTopRec0.Dadd0.LastIndexOf(" ")
@@ -92,10 +91,10 @@ Partial Public Class mainform
                     IvTopRec0.Dcity0 = Mid$(Rub & Space(90), H + 1, 40)
                 End If
 
-                If niddex = 4 Then
+                If partyNum = 4 Then
                     IvTopRec0.ph0 = Rub
                 End If
-                If niddex = 5 Then
+                If partyNum = 5 Then
                     IvTopRec0.fax0 = Rub
                 End If
             End While
@@ -257,7 +256,7 @@ Partial Public Class mainform
 
                 'Find Product Code and confirm price 
                 found = 0
-                Dim subtotal As Decimal
+                Dim lineQty As Decimal
                 For partrec As Integer = 1 To partarayENDI
                     ' Matching ignores case and surrounding spaces, and the first match wins.
                     ' found stays 0 when no stock record matches, and the line keeps the order's
@@ -315,11 +314,11 @@ Partial Public Class mainform
                 ' Sell price is cost plus the default tax: a cost of 100 at a tax of 10 gives 110.
                 ivlist0(qp).Sell0 = (Val(ivlist0(qp).cost0) + (Val(ivlist0(qp).cost0) * (tax / 100))).ToString
                 IvTopRec0.PageLen0 = qp.ToString
-                subtotal = Val(ivlist0(qp).Qty0)
+                lineQty = Val(ivlist0(qp).Qty0)
                 ' Totals are per line times quantity: 2 of the line above add 220 to Ivtot and 20
                 ' to ivtax.
-                Ivtot = Ivtot + (Val(ivlist0(qp).Sell0) * subtotal)
-                ivtax = ivtax + (Val(ivlist0(qp).cost0) * subtotal * (tax / 100))
+                Ivtot = Ivtot + (Val(ivlist0(qp).Sell0) * lineQty)
+                ivtax = ivtax + (Val(ivlist0(qp).cost0) * lineQty * (tax / 100))
 
             Else
                 Exit While
@@ -383,7 +382,7 @@ Partial Public Class mainform
         End If
 
 
-        Call xml3(instanceId)
+        Call writeReceiptXml(instanceId)
 
         If xmlUtilfil0.printord0 Then
             J = 0

@@ -1,7 +1,7 @@
 Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
-    Sub xml3(ByRef fileorderno As String)
+    Sub writeReceiptXml(ByRef fileorderno As String)
 
         On Error Resume Next
 
@@ -229,15 +229,12 @@ err:
 
         Dim email0 As String
 
-        Dim ptemp As String
-        Dim ptemp2 As String
+        Dim item As String
+        Dim sku As String
 
         Dim ordno As String
-        Dim iTemp As Integer
 
-        Dim znot1 As String
-        ptemp = " "
-        znot1 = " "
+        item = " "
 
         cleanInvTop(IvTopRec0)
         Printing.PForeColor = Color.Black
@@ -247,9 +244,7 @@ err:
         ' position.
         CL = 1
 
-        znot1 = gettextf(CL, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
-
-        IvTopRec0.job0 = znot1
+        IvTopRec0.job0 = gettextf(CL, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
 
         CL = 1
         ordno = gettextf(CL, textstr, "<OrderNumber>", "</OrderNumber>")
@@ -421,25 +416,25 @@ err:
         Do
 
             ' Items must be numbered 1, 2, 3 in order; the first missing number ends the list.
-            ptemp = gettextf(iv, textstr, "<InvoiceItem number=" & Chr(34) & (CL + 1).ToString & Chr(34), "</InvoiceItem")
+            item = gettextf(iv, textstr, "<InvoiceItem number=" & Chr(34) & (CL + 1).ToString & Chr(34), "</InvoiceItem")
             ' The limit is 80 lines, as for a PO_ order. The lines already read stay on the invoice.
-            If Trim(ptemp) > "" AndAlso CL >= 80 Then
+            If Trim(item) > "" AndAlso CL >= 80 Then
                 MsgBox("Invoice Number " & Pre & InvNumber.ToString & " has more than 80 lines Please Check!")
                 Exit Do
             End If
-            If Trim(ptemp) > "" Then
+            If Trim(item) > "" Then
                 CL = CL + 1
 
                 HL = 1
-                Rub = gettextf(HL, ptemp, "<ItemQty>", "</ItemQty>")
+                Rub = gettextf(HL, item, "<ItemQty>", "</ItemQty>")
                 ivlist0(CL).Qty0 = Format(Val(Rub), "0.##").PadRight(6)
 
                 HL = 1
-                ptemp2 = gettextf(HL, ptemp, "<ItemSKU>", "</ItemSKU>")
-                ivlist0(CL).partnum0 = Trim(ptemp2).PadRight(15)
+                sku = gettextf(HL, item, "<ItemSKU>", "</ItemSKU>")
+                ivlist0(CL).partnum0 = Trim(sku).PadRight(15)
 
                 HL = 1
-                Rub = gettextf(HL, ptemp, "<ItemName>", "</ItemName>")
+                Rub = gettextf(HL, item, "<ItemName>", "</ItemName>")
                 ivlist0(CL).partname0 = Trim(Rub).PadRight(45)
 
                 HL = 1
@@ -447,27 +442,24 @@ err:
 
                 ' The price is divided by the quantity, with 0 taken as 1: price 30 and quantity 4
                 ' give a cost of 7.5.
-                Rub = gettextf(HL, ptemp, "<ItemPriceExclGST>", "</ItemPriceExclGST>")
+                Rub = gettextf(HL, item, "<ItemPriceExclGST>", "</ItemPriceExclGST>")
 
                 HL = 1
-                tot = Val(gettextf(HL, ptemp, "<ItemQty>", "</ItemQty>"))
+                tot = Val(gettextf(HL, item, "<ItemQty>", "</ItemQty>"))
 
                 If tot = 0 Then tot = 1
                 Rub = (Val(Rub) / tot).ToString
                 ivlist0(CL).cost0 = Trim(Rub).PadRight(10)
 
-                iTemp = 0
-
                 ' The first stock part whose groupNam0 equals the SKU replaces the web number and
                 ' name and links the record; with no match, the web values stay and no record
                 ' number is set.
                 For partCount As Integer = 1 To partarayENDI
-                    If UCase(Trim(part0(partCount).groupNam0)) = UCase(Trim(ptemp2)) Then
+                    If UCase(Trim(part0(partCount).groupNam0)) = UCase(Trim(sku)) Then
                         ivlist0(CL).partnum0 = part0(partCount).partnum0
                         ivlist0(CL).partname0 = part0(partCount).partname0
                         ivlist0(CL).recordNum0 = partCount.ToString.PadRight(5)
                         ivlist0(CL).FileName0 = Trim(xmlUtilfil0.xmlstockfile0).PadRight(8)
-                        iTemp = partCount
                         Exit For
                     End If
                 Next
@@ -489,7 +481,7 @@ err:
         Next 'CL
         saveInvoice(Pre, InvNumber)
 
-        If CBool(xmlUtilfil0.printord0) Then
+        If xmlUtilfil0.printord0 Then
             ' Running totals are zeroed so the printout starts from clean sums.
             J = 0
             Printing.alinex = Val(CompSetup0.LEFTaline0) * 3.78
