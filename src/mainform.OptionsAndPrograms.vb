@@ -1,8 +1,6 @@
 Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     Private Sub refreshBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles refreshBut.Click
         fileFillList(fileListBox1, NetPath & filefolder, "*.XML ", 0)
         fileListBox1.Refresh()

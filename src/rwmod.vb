@@ -7,7 +7,6 @@ Imports System.IO
 Module rwmod
     Public SortIndex As Integer
     <VBFixedString(5)> Public reci0 As String
-    Private TNetPath As String
 
     ''' <summary>
     ''' Sorts elements start to last of arr in place by the text of each element, so numbers sort as
@@ -707,13 +706,13 @@ OE10:
         ' a shared stream and sliced by column.
         endi = 1
         Dim bstream As New FileStream(NetPath & openname, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, ln)
-        Dim versin As Integer = Val(bstream.Length) / ln
-        ReDim part0(versin + 500)
-        ReDim parttemp0(versin + 500)
+        Dim recordCount As Integer = Val(bstream.Length) / ln
+        ReDim part0(recordCount + 500)
+        ReDim parttemp0(recordCount + 500)
         Dim bread As New StreamReader(bstream)
         Dim bline(ln) As Char
         Dim templine As String
-        For K = 1 To versin
+        For K = 1 To recordCount
             bread.ReadBlock(bline, 0, ln)
             templine = New String(bline)
             ' The record number comes from the position in the file. Columns 1-5 are not read.
@@ -778,7 +777,7 @@ OE10:
         Next
         bread = Nothing
         bstream.Close()
-        endi = versin
+        endi = recordCount
         Exit Sub
 OE10:
         If Err.Number = 70 Or Err.Number = 75 Then
@@ -1149,7 +1148,7 @@ OE10:
 
     Private Function GetFontFromRecordf(ByVal rcnum As Integer) As Font
         Dim tofont1 As Font
-        If Trim(HEAD0(rcnum).fontname0).Equals("") Then HEAD0(rcnum).fontname0 = Trim("Times New Roman")
+        If Trim(HEAD0(rcnum).fontname0).Equals("") Then HEAD0(rcnum).fontname0 = "Times New Roman"
         ' Always 18 point. The bold, italic and underline flags each add to the style already set.
         tofont1 = New Font(Trim(HEAD0(rcnum).fontname0), 18, FontStyle.Regular)
         If Val(HEAD0(rcnum).boldtype0) = 1 Then tofont1 = New Font(tofont1, tofont1.Style Or FontStyle.Bold)
