@@ -116,11 +116,11 @@ Public Module Printing
     ''' <summary>
     ''' Prints text wrapped at spaces (and at its own line breaks) into lines no wider than width.
     ''' The first line starts at x, the others at x2 (0 means x) and end where the first may end.
-    ''' At most a lines are printed, b apart; y moves down b for every line printed, so it ends
-    ''' one line below the last. An empty text still takes one line. A word too long for a line
-    ''' is cut where the line is full.
+    ''' At most maxLines lines are printed, lineStep apart; y moves down lineStep for every line
+    ''' printed, so it ends one line below the last. An empty text still takes one line. A word too
+    ''' long for a line is cut where the line is full.
     ''' </summary>
-    Public Sub TextLongprint(ByVal e As Object, ByVal text As String, ByVal width As Single, ByVal x As Single, ByRef y As Integer, ByVal a As Integer, ByVal b As Integer, ByVal x2 As Single)
+    Public Sub TextLongprint(ByVal e As Object, ByVal text As String, ByVal width As Single, ByVal x As Single, ByRef y As Integer, ByVal maxLines As Integer, ByVal lineStep As Integer, ByVal x2 As Single)
         Dim g As Graphics = PageGraphics(e)
         Dim lines As Integer = 0
         Dim lx As Single
@@ -131,11 +131,11 @@ Public Module Printing
         Using f As Font = CurrentFont(), br As New SolidBrush(PForeColor)
             For Each para As String In Split(text, vbLf)
                 Do
-                    If lines >= a Then Exit Sub
+                    If lines >= maxLines Then Exit Sub
                     If lines = 0 Then lx = x Else lx = x2
                     n = FitCount(g, para, f, width - (lx - x))
                     DrawAt(g, RTrim(para.Substring(0, n)), f, br, lx + alinex, y + aliney)
-                    y = y + b
+                    y = y + lineStep
                     lines = lines + 1
                     para = LTrim(para.Substring(n))
                 Loop While para <> ""
@@ -162,15 +162,15 @@ Public Module Printing
     End Function
 
     ''' <summary>
-    ''' A box outline; b above 0 rounds its corners with radius b, a non-zero fills it with
+    ''' A box outline; a radius above 0 rounds its corners, a non-zero fill fills it with
     ''' PForeColor.
     ''' </summary>
-    Public Sub PrintRectangle(ByVal e As Object, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, Optional ByVal a As Integer = 0, Optional ByVal b As Single = 0)
+    Public Sub PrintRectangle(ByVal e As Object, ByVal x As Single, ByVal y As Single, ByVal w As Single, ByVal h As Single, Optional ByVal fill As Integer = 0, Optional ByVal radius As Single = 0)
         Dim g As Graphics = PageGraphics(e)
         x = x + alinex : y = y + aliney
         Using path As New System.Drawing.Drawing2D.GraphicsPath, p As Pen = MakePen()
-            If b > 0 And w > 0 And h > 0 Then
-                Dim d As Single = Math.Min(2 * b, Math.Min(w, h))
+            If radius > 0 And w > 0 And h > 0 Then
+                Dim d As Single = Math.Min(2 * radius, Math.Min(w, h))
                 path.AddArc(x, y, d, d, 180, 90)
                 path.AddArc(x + w - d, y, d, d, 270, 90)
                 path.AddArc(x + w - d, y + h - d, d, d, 0, 90)
@@ -179,7 +179,7 @@ Public Module Printing
             Else
                 path.AddRectangle(New RectangleF(x, y, w, h))
             End If
-            If a <> 0 Then
+            If fill <> 0 Then
                 Using br As New SolidBrush(PForeColor)
                     g.FillPath(br, path)
                 End Using
@@ -216,20 +216,20 @@ Public Module Printing
 
     ''' <summary>
     ''' A box across the top (0 to 765 by 0 to 100) holding the business name and title. A
-    ''' non-zero n adds the letterhead's contact line, HEAD0(3).
+    ''' non-zero contactLine adds the letterhead's contact line, HEAD0(3).
     ''' </summary>
-    Public Sub PrintTopBox(ByVal e As Object, ByVal title As String, ByVal n As Integer)
+    Public Sub PrintTopBox(ByVal e As Object, ByVal title As String, ByVal contactLine As Integer)
         Dim g As Graphics = PageGraphics(e)
         Using p As Pen = MakePen()
             g.DrawRectangle(p, alinex, aliney, 765, 100)
         End Using
         Using f As Font = HeadFont(1, 18)
-            DrawCentred(g, Trim(HEAD0(1).textdata0), f, 382, If(n <> 0, 8, 18))
+            DrawCentred(g, Trim(HEAD0(1).textdata0), f, 382, If(contactLine <> 0, 8, 18))
         End Using
         Using f As Font = MakeFont("Times New Roman", 12, FontStyle.Bold)
-            DrawCentred(g, title, f, 382, If(n <> 0, 42, 55))
+            DrawCentred(g, title, f, 382, If(contactLine <> 0, 42, 55))
         End Using
-        If n <> 0 Then
+        If contactLine <> 0 Then
             Using f As Font = MakeFont("Times New Roman", 10, FontStyle.Regular)
                 DrawCentred(g, Trim(HEAD0(3).textdata0), f, 382, 70)
             End Using
