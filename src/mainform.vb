@@ -22,13 +22,13 @@ Partial Public Class mainform
     End Sub
 
     Private Sub mainform_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim z1 As String = "Util.fil"
+        Dim loadname As String = "Util.fil"
         Dim x As Integer = 0, y As Integer = 1
-        Dim xenddir1 As DirectoryInfo
-        Dim z2 As FileInfo
+        Dim inFolder As DirectoryInfo
+        Dim salesFile As FileInfo
 
 
-        rwmod.loadNoPath(z1, x, y, 2, utln)
+        rwmod.loadNoPath(loadname, x, y, 2, utln)
         computer = Trim(Utilfile0.ComputerNum0)
         ' The company is chosen only once per run; tagCompany = 1 below keeps a later load from
         ' switching NetPath and bizName.
@@ -102,28 +102,28 @@ Partial Public Class mainform
         ' load or a folder that cannot be made does not stop the form from opening.
         On Error Resume Next
         ' Creates the waiting folder when missing so the list below has a folder to read.
-        xenddir1 = New DirectoryInfo(NetPath & filefolder)
-        If xenddir1.Exists = False Then
+        inFolder = New DirectoryInfo(NetPath & filefolder)
+        If inFolder.Exists = False Then
             MkDir(NetPath & filefolder)
         End If
-        xenddir1 = Nothing
+        inFolder = Nothing
         Cursor = Cursors.WaitCursor
 
         rwmod.fileFillList(fileListBox1, NetPath & filefolder, "*.XML ", 0)
         rwmod.fileFillList(fileListBx2, NetPath & filefolder2, "*.XML ", 0)
         ' Setup files are kept per computer, so with computer "3" this loads "pinSetup3.fil".
-        z1 = "pinSetup" & computer & ".fil"
+        loadname = "pinSetup" & computer & ".fil"
         x = 0 : y = 1
-        rwmod.loadone(z1, x, y, 26, pinsetupln)
-        z1 = "AllSetup.fil"
+        rwmod.loadone(loadname, x, y, 26, pinsetupln)
+        loadname = "AllSetup.fil"
         x = 0 : y = 1
-        rwmod.loadone(z1, x, y, 6, SUln)
-        z1 = "InvSetup" & computer & ".fil"
+        rwmod.loadone(loadname, x, y, 6, SUln)
+        loadname = "InvSetup" & computer & ".fil"
         x = 0 : y = 1
-        rwmod.loadone(z1, x, y, 7, compsetupln)
-        z1 = "xmlUtilfil.fil"
+        rwmod.loadone(loadname, x, y, 7, compsetupln)
+        loadname = "xmlUtilfil.fil"
         x = 0 : y = 1
-        rwmod.loadone(z1, x, y, 33, utln)
+        rwmod.loadone(loadname, x, y, 33, utln)
 
         ' A radio is only ever checked here, never cleared, so when no flag is 1 the designer's
         ' choice stands.
@@ -152,7 +152,7 @@ Partial Public Class mainform
         End If
 
 
-        z1 = "Anamedata.bw3" : rwmod.loadone(z1, H, 0, 0, custln)
+        loadname = "Anamedata.bw3" : rwmod.loadone(loadname, H, 0, 0, custln)
         If H > custendi And subfind = 0 Then Loadcust("Anamedata.bw3", custendi, custln)
 
         rwmod.LOADHEAD() ' load header file
@@ -160,13 +160,13 @@ Partial Public Class mainform
 
         ' Each tax year has its own sales file named from the stock file and taxyear, so the first
         ' run in a new tax year finds it missing and starts one.
-        z2 = New FileInfo(NetPath & Trim(xmlUtilfil0.xmlstockfile0) & taxyear & ".Pbs")
-        If z2.Exists = False Then
+        salesFile = New FileInfo(NetPath & Trim(xmlUtilfil0.xmlstockfile0) & taxyear & ".Pbs")
+        If salesFile.Exists = False Then
             MsgBox("Starting a new Sales file for this year. This may take a minute or two ", MsgBoxStyle.Information)
             Cursor = Cursors.WaitCursor
             resetsalesFile(Trim(xmlUtilfil0.xmlstockfile0) & ".Pbr", Trim(xmlUtilfil0.xmlstockfile0) & taxyear & ".Pbs", 0, 0, saleLn)
         End If
-        z2 = Nothing
+        salesFile = Nothing
         Cursor = Cursors.Default
     End Sub
 
@@ -181,7 +181,7 @@ Partial Public Class mainform
 
     Private Sub delBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DelBut.Click
         Dim Result As Integer
-        Dim stringnum As String
+        Dim fname As String
         ' Nothing selected gives SelectedIndex -1; a blank item text is treated the same.
         If fileListBox1.SelectedIndex = -1 Or Trim(fileListBox1.Text) = "" Then
 
@@ -208,9 +208,9 @@ Partial Public Class mainform
         On Error Resume Next
         For Each idx As Integer In fileListBox1.SelectedIndices
 
-            stringnum = fileListBox1.Items(idx).ToString()
+            fname = fileListBox1.Items(idx).ToString()
             ' Only files in the waiting folder are deleted; the processed list is just reloaded.
-            Kill(NetPath & filefolder & stringnum)
+            Kill(NetPath & filefolder & fname)
 
 
         Next idx
@@ -232,7 +232,7 @@ Partial Public Class mainform
 
     Private Sub makeBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles makeBut.Click
         Dim result As Integer
-        Dim stringnum As String
+        Dim fname As String
 
         If fileListBox1.SelectedIndex = -1 Or Trim(fileListBox1.Text) = "" Then
 
@@ -249,23 +249,23 @@ Partial Public Class mainform
         ' still re-enabled afterwards.
         On Error Resume Next
         For Each idx As Integer In fileListBox1.SelectedIndices
-            stringnum = fileListBox1.Items(idx).ToString()
+            fname = fileListBox1.Items(idx).ToString()
 
             ' Drops the last four characters, the extension, so "PO_1234.XML" gives "PO_1234"
             ' before BCaseF.
-            xmlName = BCaseF(Mid(stringnum, 1, Len(stringnum) - 4))
+            xmlName = BCaseF(Mid(fname, 1, Len(fname) - 4))
             textstr = " " 'clear string buffer
             ' The whole file is read into textstr before either parser is called. A file that
             ' can't be read is named and skipped.
             Err.Clear()
-            textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & stringnum)
-            If Err.Number <> 0 Then MsgBox(NetPath & filefolder & stringnum & " could not be read " & Str(Err.Number) & " - " & Err.Description) : Continue For
+            textstr = My.Computer.FileSystem.ReadAllText(NetPath & filefolder & fname)
+            If Err.Number <> 0 Then MsgBox(NetPath & filefolder & fname & " could not be read " & Str(Err.Number) & " - " & Err.Description) : Continue For
             ' Names starting with PO_ in any case go to getxml; every other file goes to
             ' getWebXml.
             If UCase(Mid(xmlName, 1, 3)) = "PO_" Then
-                getxml(stringnum)
+                getxml(fname)
             Else
-                getWebXml(stringnum)
+                getWebXml(fname)
             End If
 
 
