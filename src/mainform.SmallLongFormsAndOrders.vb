@@ -379,19 +379,19 @@ Partial Public Class mainform
         Dim Y As Integer
         Dim Z As Integer
         Dim X1 As String
-        Dim X2 As String
-        Dim ordernumber As String
+        Dim orderno As String
+        Dim invno As String
         Dim parthead As String
         Dim RIC As Integer
         ' On page 2 the whole order body is skipped and only the barcodes are drawn.
         If pageNum = 2 Then
             L = 100
-            RIC = 1 : ordernumber = gettextf(RIC, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
-            RIC = 1 : X2 = gettextf(RIC, textstr, "<OrderNumber>", "</OrderNumber>")
+            RIC = 1 : invno = gettextf(RIC, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
+            RIC = 1 : orderno = gettextf(RIC, textstr, "<OrderNumber>", "</OrderNumber>")
         Else
             X1 = " "
-            X2 = " "
-            ordernumber = " "
+            orderno = " "
+            invno = " "
             On Error GoTo L1
             PForeColor = Color.Black
             PrintTopBox(e, "XML ORDER " & xmlName & " / INVOICE " & Pre & InvNumber.ToString, 0) ' no pur or tel number
@@ -410,11 +410,11 @@ Partial Public Class mainform
             PrintLine(e, 0, L, 765, L) ' separate invoice number
             L = L + 5
             RIC = 1
-            ordernumber = gettextf(RIC, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
-            PrintText(e, ordernumber, 10, L)
+            invno = gettextf(RIC, textstr, "<InvoiceNumber>", "</InvoiceNumber>")
+            PrintText(e, invno, 10, L)
             L = L + 15
             RIC = 1
-            X2 = gettextf(RIC, textstr, "<OrderNumber>", "</OrderNumber>")
+            orderno = gettextf(RIC, textstr, "<OrderNumber>", "</OrderNumber>")
             Rub = gettextf(RIC, textstr, "<InvoiceDay>", "</InvoiceDay>")
             Rub = Rub & "-" & gettextf(RIC, textstr, "<InvoiceMonth>", "</InvoiceMonth>")
             Rub = Rub & "-" & gettextf(RIC, textstr, "<InvoiceYear>", "</InvoiceYear>")
@@ -422,7 +422,7 @@ Partial Public Class mainform
             parthead = "Order Date : " & Rub
             PrintText(e, parthead, 10, L)
             RIC = 1
-            parthead = "ORDER No. " & X2
+            parthead = "ORDER No. " & orderno
             PrintText(e, parthead, 300, L) ' order number
             L = L + 20
             PrintLine(e, 0, L, 765, L)
@@ -567,11 +567,11 @@ Partial Public Class mainform
             End If
         End If
         ' One barcode control draws all three images. Its Text must be set before each GetImage.
-        C1BarCode1.Text = Trim(ordernumber)
+        C1BarCode1.Text = Trim(invno)
         Y = 900
         X = 10
         PrintImage(e, C1BarCode1.GetImage(Imaging.ImageFormat.Bmp), X, Y, 280, 60)
-        C1BarCode1.Text = Trim(X2)
+        C1BarCode1.Text = Trim(orderno)
         Y = 900
         X = 485
         PrintImage(e, C1BarCode1.GetImage(Imaging.ImageFormat.Bmp), X, Y, 280, 60)
