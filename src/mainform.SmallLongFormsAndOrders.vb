@@ -33,7 +33,6 @@ Partial Public Class mainform
         InvoiceStatus(ivname)
         Dim Z As Integer
         Dim RIC As Integer
-        Dim Txt As String
         Z = TextWidth(e, Rub)
         ' The title is centered in a 250-wide box. For example, a text width of 100 starts 75 in
         ' from the box's left edge.
@@ -59,12 +58,9 @@ Partial Public Class mainform
             RIC = 705
             If P = 1 Then
                 PFontBold = True
-                Txt = "GOODS RECEIVED"
-                PrintText(e, Txt, 25, RIC + 55)
-                Txt = "Date"
-                PrintText(e, Txt, 25, RIC + 80)
-                Txt = "Signature    "
-                PrintText(e, Txt, 180, RIC + 80)
+                PrintText(e, "GOODS RECEIVED", 25, RIC + 55)
+                PrintText(e, "Date", 25, RIC + 80)
+                PrintText(e, "Signature    ", 180, RIC + 80)
                 PFontBold = False
             Else
                 RIC = 741
@@ -88,10 +84,8 @@ Partial Public Class mainform
                 PFontBold = True
                 ' The width is measured with two trailing spaces, which sets the text slightly
                 ' left of the 390 center.
-                Txt = Trim$(CompSetup0.condition0) & "  "
-                Z = TextWidth(e, Txt)
-                Txt = Trim$(CompSetup0.condition0)
-                PrintText(e, Txt, 390 - (Z / 2), RIC - 3)
+                Z = TextWidth(e, Trim$(CompSetup0.condition0) & "  ")
+                PrintText(e, Trim$(CompSetup0.condition0), 390 - (Z / 2), RIC - 3)
                 PFontSize = 8
                 PFontBold = False
                 RIC = RIC + 18
@@ -112,7 +106,6 @@ Partial Public Class mainform
         PDrawWidth = 0.8
         ' The title box is 255 wide, 5 more than the 250 used to center the title.
         PrintRectangle(e, Val(HEAD0(1).width0), Val(HEAD0(1).height0), 255, 34, 0, 5)
-        Dim Txt As String
         ' A two-address layout draws two stacked boxes with paired "1>" and "2>" marks. Any other
         ' layout draws one box.
         If Val(CompSetup0.TwoAddress0) = 1 And ivname <> "Statement" Then
@@ -120,22 +113,16 @@ Partial Public Class mainform
             PrintRectangle(e, 15, 260, 460, 74, 0, 5)
             PFontName = "Times New Roman"
             PFontSize = 8
-            Txt = "2>"
-            PrintText(e, Txt, -4, 405)
-            Txt = "2>"
-            PrintText(e, Txt, -4, 780)
-            Txt = "1>"
-            PrintText(e, Txt, -4, 329)
-            Txt = "1>"
-            PrintText(e, Txt, -4, 755)
+            PrintText(e, "2>", -4, 405)
+            PrintText(e, "2>", -4, 780)
+            PrintText(e, "1>", -4, 329)
+            PrintText(e, "1>", -4, 755)
         Else
             PrintRectangle(e, 15, 225, 455, 100, 0, 5)
             PFontName = "Times New Roman"
             PFontSize = 10
-            Txt = ">"
-            PrintText(e, Txt, -4, 370)
-            Txt = ">"
-            PrintText(e, Txt, -4, 780)
+            PrintText(e, ">", -4, 370)
+            PrintText(e, ">", -4, 780)
         End If
         PrintRectangle(e, 485, 200, 285, 150)
         PDrawWidth = 0.4
@@ -168,8 +155,7 @@ Partial Public Class mainform
         PrintRectangle(e, 20, 357, 742, 21, 0, 4)
         PDrawWidth = 0.5
         PFontSize = 5
-        Txt = "Software Copyright www.invoiceprint.example"
-        PrintText(e, Txt, 15, 1110)
+        PrintText(e, "Software Copyright www.invoiceprint.example", 15, 1110)
         PFontSize = 10
         PFontName = "Times New Roman"
         PForeColor = Color.Black
@@ -221,12 +207,9 @@ Partial Public Class mainform
             ' When P = 1 the receipt lines end the page, and pageNum is reset to 0.
             If P = 1 Then
                 PFontBold = True
-                Dim Txt As String = "GOODS RECEIVED"
-                PrintText(e, Txt, 25, RIC + 55)
-                Txt = "Date"
-                PrintText(e, Txt, 25, RIC + 80)
-                Txt = "Signature    "
-                PrintText(e, Txt, 180, RIC + 80)
+                PrintText(e, "GOODS RECEIVED", 25, RIC + 55)
+                PrintText(e, "Date", 25, RIC + 80)
+                PrintText(e, "Signature    ", 180, RIC + 80)
                 PFontBold = False
                 pageNum = 0
                 Exit Sub
@@ -381,7 +364,6 @@ Partial Public Class mainform
         Dim X1 As String
         Dim orderno As String
         Dim invno As String
-        Dim parthead As String
         Dim RIC As Integer
         ' On page 2 the whole order body is skipped and only the barcodes are drawn.
         If pageNum = 2 Then
@@ -419,24 +401,20 @@ Partial Public Class mainform
             Rub = Rub & "-" & gettextf(RIC, textstr, "<InvoiceMonth>", "</InvoiceMonth>")
             Rub = Rub & "-" & gettextf(RIC, textstr, "<InvoiceYear>", "</InvoiceYear>")
             Rub = Rub & "    " & gettextf(RIC, textstr, "<Time>", "</Time>")
-            parthead = "Order Date : " & Rub
-            PrintText(e, parthead, 10, L)
+            PrintText(e, "Order Date : " & Rub, 10, L)
             RIC = 1
-            parthead = "ORDER No. " & orderno
-            PrintText(e, parthead, 300, L) ' order number
+            PrintText(e, "ORDER No. " & orderno, 300, L) ' order number
             L = L + 20
             PrintLine(e, 0, L, 765, L)
             L = L + 20
             Y = L
-            parthead = "Bill To:   "
-            PrintText(e, parthead, 10, L) ' bill to
+            PrintText(e, "Bill To:   ", 10, L) ' bill to
             L = L + 15
             RIC = 1 : X1 = gettextf(RIC, textstr, "<FirstName>", "</FirstName>")
             RIC = 1 : Rub = gettextf(RIC, textstr, "<LastName>", "</LastName>")
             ' With no first name only the last name is printed, which avoids a leading space.
             If Trim(X1) <> "" Then
-                parthead = Trim(X1) & " " & Rub
-                PrintText(e, parthead, 10, L)
+                PrintText(e, Trim(X1) & " " & Rub, 10, L)
                 L = L + 15
             Else
                 PrintText(e, Rub, 10, L)
@@ -447,28 +425,24 @@ Partial Public Class mainform
             L = L + 15
             RIC = 1 : X1 = gettextf(RIC, textstr, "<BillingCity>", "</BillingCity>")
             RIC = 1 : Rub = gettextf(RIC, textstr, "<BillingPostcode>", "</BillingPostcode>")
-            parthead = X1 & "  " & Rub
-            PrintText(e, parthead, 10, L)
+            PrintText(e, X1 & "  " & Rub, 10, L)
             L = L + 15
             RIC = 1 : Rub = gettextf(RIC, textstr, "<Email>", "</Email>")
             PrintText(e, Rub, 10, L)
             L = L + 15
             RIC = 1 : Rub = gettextf(RIC, textstr, "<Phone>", "</Phone>")
-            parthead = "PH." & Rub
-            PrintText(e, parthead, 10, L)
+            PrintText(e, "PH." & Rub, 10, L)
             L = L + 15
             ' The Ship To column starts at the same height as Bill To.
             L = Y
-            parthead = "Ship To :   "
-            PrintText(e, parthead, 400, L) ' ship to
+            PrintText(e, "Ship To :   ", 400, L) ' ship to
             L = L + 15
             ' Ship To reads the same FirstName and LastName tags as Bill To. Only the address tags
             ' differ.
             RIC = 1 : X1 = gettextf(RIC, textstr, "<FirstName>", "</FirstName>")
             RIC = 1 : Rub = gettextf(RIC, textstr, "<LastName>", "</LastName>")
             If Trim(X1) <> "" Then
-                parthead = Trim(X1) & " " & Rub
-                PrintText(e, parthead, 400, L)
+                PrintText(e, Trim(X1) & " " & Rub, 400, L)
                 L = L + 15
             Else
                 PrintText(e, Rub, 400, L)
@@ -479,31 +453,24 @@ Partial Public Class mainform
             L = L + 15
             RIC = 1 : X1 = gettextf(RIC, textstr, "<ShippingCity>", "</ShippingCity>")
             RIC = 1 : Rub = gettextf(RIC, textstr, "<ShippingPostcode>", "</ShippingPostcode>")
-            parthead = X1 & "  " & Rub
-            PrintText(e, parthead, 400, L)
+            PrintText(e, X1 & "  " & Rub, 400, L)
             L = L + 15
             RIC = 1 : Rub = gettextf(RIC, textstr, "<Email>", "</Email>")
             PrintText(e, Rub, 400, L)
             L = L + 15
             RIC = 1 : Rub = gettextf(RIC, textstr, "<Phone>", "</Phone>")
-            parthead = "PH." & Rub
-            PrintText(e, parthead, 400, L)
+            PrintText(e, "PH." & Rub, 400, L)
             L = L + 15 ' bill ship to
             RIC = 1 : PFontSize = 8
             ' The six address rows end at Y+75, so a fixed 110 clears them whatever L reached.
             Y = Y + 110
             PrintLine(e, 0, Y, 765, Y)
             Y = Y + 5
-            parthead = "Qty. "
-            PrintText(e, parthead, 10, Y)
-            parthead = "Part No. "
-            PrintText(e, parthead, 60, Y)
-            parthead = "Description "
-            PrintText(e, parthead, 150, Y)
-            parthead = "Unit"
-            PrintText(e, parthead, 650, Y, False)
-            parthead = "Total"
-            PrintText(e, parthead, 750, Y, False)
+            PrintText(e, "Qty. ", 10, Y)
+            PrintText(e, "Part No. ", 60, Y)
+            PrintText(e, "Description ", 150, Y)
+            PrintText(e, "Unit", 650, Y, False)
+            PrintText(e, "Total", 750, Y, False)
             Y = Y + 15
             PrintLine(e, 0, Y, 765, Y)
             Y = Y + 10
@@ -524,16 +491,16 @@ Partial Public Class mainform
                     Rub = gettextf(X, X1, "<ItemName>", "</ItemName>")  ' description
                     PrintText(e, Rub, 150, Y)
                     X = 1
-                    Rub = gettextf(X, X1, "<ItemPriceExclGST>", "</ItemPriceExclGST>") : parthead = Format(Val(Rub), "0.0000")
-                    PrintText(e, parthead, 750, Y, False) ' total
+                    Rub = gettextf(X, X1, "<ItemPriceExclGST>", "</ItemPriceExclGST>")
+                    PrintText(e, Format(Val(Rub), "0.0000"), 750, Y, False) ' total
                     ' ItemPriceExclGST is treated as the line total and divided by the quantity
                     ' for the unit column. For example, 30 with quantity 4 prints 30.0000 as the
                     ' total and 7.5000 as the unit price. An empty or zero quantity counts as 1,
                     ' so no division by zero is made.
                     X = 1 : tot = Val(gettextf(X, X1, "<ItemQty>", "</ItemQty>"))
                     If tot = 0 Then tot = 1
-                    Rub = (Val(Rub) / tot).ToString : parthead = Format(Val(Rub), "0.0000")
-                    PrintText(e, parthead, 650, Y, False) ' ea
+                    Rub = (Val(Rub) / tot).ToString
+                    PrintText(e, Format(Val(Rub), "0.0000"), 650, Y, False) ' ea
                     Z = Z + 1
                 Else
                     Exit Do
@@ -544,20 +511,16 @@ Partial Public Class mainform
             Y = Y + 20
             X = 1 'info box
             Rub = gettextf(X, textstr, "<PaymentType>", "</PaymentType>")  ' payment type
-            parthead = "Payment Type = " & Rub
-            PrintText(e, parthead, 10, Y)
+            PrintText(e, "Payment Type = " & Rub, 10, Y)
             X = 1 : Rub = gettextf(X, textstr, "<InvoiceTotalExclGST>", "</InvoiceTotalExclGST>") ' Total ExGST
             ' The "c" format uses the current culture's currency symbol and decimals.
-            parthead = "Ex GST Total =   " & Format(Val(Rub), "c")
-            PrintText(e, parthead, 750, Y, False) ' Total ExGST
+            PrintText(e, "Ex GST Total =   " & Format(Val(Rub), "c"), 750, Y, False) ' Total ExGST
             Y = Y + 15
             X = 1 : Rub = gettextf(X, textstr, "<InvoiceTotalGST>", "</InvoiceTotalGST>") ' gst
-            parthead = "GST Total =   " & Format(Val(Rub), "c")
-            PrintText(e, parthead, 750, Y, False) ' GST
+            PrintText(e, "GST Total =   " & Format(Val(Rub), "c"), 750, Y, False) ' GST
             Y = Y + 15
             X = 1 : Rub = gettextf(X, textstr, "<InvoiceTotalInclGST>", "</InvoiceTotalInclGST>")
-            parthead = "Total =   " & Format(Val(Rub), "c")
-            PrintText(e, parthead, 750, Y, False)
+            PrintText(e, "Total =   " & Format(Val(Rub), "c"), 750, Y, False)
             Y = Y + 15
             ' The barcodes are drawn from 900 down. A body that ends past 850 advances pageNum and
             ' leaves the barcodes for the next page.

@@ -8,60 +8,45 @@ Partial Public Class mainform
     Inherits System.Windows.Forms.Form
 
     Private Sub print1address(ByVal e As Object, ByRef T As Integer, ByRef L As Integer)
-        Dim Txt As String
         L = 5 : T = 225
         PFontSize = 12
         PFontName = "Times New Roman"
         PFontBold = False : PFontItalic = False
         T = T + 5
-        Txt = "To: "
-        PrintText(e, Txt, 65, T, True)
+        PrintText(e, "To: ", 65, T, True)
         If Trim(IvTopRec0.first0) = "" Then
-            Txt = Trim(IvTopRec0.name0)
-            PrintText(e, Txt, 100, T, True)
+            PrintText(e, Trim(IvTopRec0.name0), 100, T, True)
         Else
-            Txt = Trim(IvTopRec0.first0) & "  " & Trim(IvTopRec0.name0)
-            PrintText(e, Txt, 100, T, True)
+            PrintText(e, Trim(IvTopRec0.first0) & "  " & Trim(IvTopRec0.name0), 100, T, True)
         End If
         If Trim(IvTopRec0.contact0) <> "" Then
             T = T + 18
-            Txt = Trim(IvTopRec0.contact0)
-            PrintText(e, Txt, 100, T, True)
+            PrintText(e, Trim(IvTopRec0.contact0), 100, T, True)
         End If
         T = T + 18
         ' A zero add2tag0 prints the postal address. Anything else prints the D-prefixed delivery
         ' address.
         If Val(IvTopRec0.add2tag0) = 0 Then
-            Txt = Trim(IvTopRec0.add0)
-            PrintText(e, Txt, 100, T, True)
+            PrintText(e, Trim(IvTopRec0.add0), 100, T, True)
             T = T + 18
-            Txt = Trim(IvTopRec0.city0)
             ' A city wider than 300 units pushes the postcode onto its own line at x 350.
             ' Otherwise the postcode follows the city on the same line.
-            If TextWidth(e, Txt) > 300 Then
-                Txt = Trim(IvTopRec0.city0)
-                PrintText(e, Txt, 100, T, True)
+            If TextWidth(e, Trim(IvTopRec0.city0)) > 300 Then
+                PrintText(e, Trim(IvTopRec0.city0), 100, T, True)
                 T = T + 18
-                Txt = Trim(IvTopRec0.post0)
-                PrintText(e, Txt, 350, T, True)
+                PrintText(e, Trim(IvTopRec0.post0), 350, T, True)
             Else
-                Txt = Trim(IvTopRec0.city0) & "  " & Trim(IvTopRec0.post0)
-                PrintText(e, Txt, 100, T, True)
+                PrintText(e, Trim(IvTopRec0.city0) & "  " & Trim(IvTopRec0.post0), 100, T, True)
             End If
         Else
-            Txt = Trim(IvTopRec0.Dadd0)
-            PrintText(e, Txt, 100, T, True)
+            PrintText(e, Trim(IvTopRec0.Dadd0), 100, T, True)
             T = T + 18
-            Txt = Trim(IvTopRec0.Dcity0)
-            If TextWidth(e, Txt) > 300 Then
-                Txt = Trim(IvTopRec0.Dcity0)
-                PrintText(e, Txt, 100, T, True)
+            If TextWidth(e, Trim(IvTopRec0.Dcity0)) > 300 Then
+                PrintText(e, Trim(IvTopRec0.Dcity0), 100, T, True)
                 T = T + 18
-                Txt = Trim(IvTopRec0.Dpost0)
-                PrintText(e, Txt, 350, T, True)
+                PrintText(e, Trim(IvTopRec0.Dpost0), 350, T, True)
             Else
-                Txt = Trim(IvTopRec0.Dcity0) & "  " & Trim(IvTopRec0.Dpost0)
-                PrintText(e, Txt, 100, T, True)
+                PrintText(e, Trim(IvTopRec0.Dcity0) & "  " & Trim(IvTopRec0.Dpost0), 100, T, True)
             End If
         End If
 
@@ -71,19 +56,16 @@ Partial Public Class mainform
         L = 25
         PFontSize = 10
         If Trim(IvTopRec0.ph0) <> "" Then
-            Txt = "Client Ph " & Trim(IvTopRec0.ph0)
-            PrintText(e, Txt, L + 6, T, True)
+            PrintText(e, "Client Ph " & Trim(IvTopRec0.ph0), L + 6, T, True)
             ' L only moves on when a number was printed, so a missing phone or fax leaves no gap.
             L = L + 180
         End If
         If Trim(IvTopRec0.fax0) <> "" Then
-            Txt = "Fax " & Trim(IvTopRec0.fax0)
-            PrintText(e, Txt, L, T, True)
+            PrintText(e, "Fax " & Trim(IvTopRec0.fax0), L, T, True)
             L = L + 150
         End If
         If Trim(IvTopRec0.MOB0) <> "" Then
-            Txt = "Mob " & Trim(IvTopRec0.MOB0)
-            PrintText(e, Txt, L, T, True)
+            PrintText(e, "Mob " & Trim(IvTopRec0.MOB0), L, T, True)
         End If
         ' The caller gets font size 11, and T and L as left by the phone row.
         PFontSize = 11
