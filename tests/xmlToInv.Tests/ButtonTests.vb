@@ -91,6 +91,7 @@ Public Class ButtonTests
 
                 main.Button1.PerformClick()
                 Assert.True(main.refreshLabel1.Visible)
+                Assert.Contains("inbw.ctl", Logged(dir, "ftpsync.log", "inbw"))
                 main.Button2.PerformClick()
                 Assert.Matches("inbw\.ctl\n.*outbw\.ctl\n$", Logged(dir, "ftpsync.log", "outbw"))
                 main.explorerBut1.PerformClick()
